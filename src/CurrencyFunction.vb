@@ -151,7 +151,7 @@ Public Class CurrencyFunction
     Public Function GetPriceForLastDeal(ByVal cur As String) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.LastDealPrice.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.LastDealPrice.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -159,7 +159,7 @@ Public Class CurrencyFunction
     Public Function GetPriceForLastDeal(ByVal cur As Integer) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.LastDealPrice.Alias)
+            Return dt.Rows(cur)(FXSO.Product.LastDealPrice.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -167,7 +167,7 @@ Public Class CurrencyFunction
     Public Function GetPriceForCalculate(ByVal cur As String) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.CalculatePrice.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.CalculatePrice.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -175,7 +175,7 @@ Public Class CurrencyFunction
     Public Function GetPriceForCalculate(ByVal cur As Integer) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.CalculatePrice.Alias)
+            Return dt.Rows(cur)(FXSO.Product.CalculatePrice.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -184,7 +184,7 @@ Public Class CurrencyFunction
     Public Function GetCrossProduct(ByVal cur As String) As String
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.CrossProduct.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.CrossProduct.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -192,7 +192,7 @@ Public Class CurrencyFunction
     Public Function GetCrossProduct(ByVal cur As Integer) As String
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.CrossProduct.Alias)
+            Return dt.Rows(cur)(FXSO.Product.CrossProduct.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -223,14 +223,14 @@ Public Class CurrencyFunction
     Public Function GetLotPrice(ByVal cur As Integer) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            If dt.Rows(cur)(Product.CrossProduct.Alias) = "" Then
-                If dt.Rows(cur)(Product.Isdirect.Alias) Then
+            If dt.Rows(cur)(FXSO.Product.CrossProduct.Alias) = "" Then
+                If dt.Rows(cur)(FXSO.Product.Isdirect.Alias) Then
                     Return 1
                 Else
                     Return dt.Rows(cur)(PriceAlias)
                 End If
             Else
-                Return dt.Rows(GetProductIndex(dt.Rows(cur)(Product.CrossProduct.Alias)))(Product.LastDatePrice.Alias)
+                Return dt.Rows(GetProductIndex(dt.Rows(cur)(FXSO.Product.CrossProduct.Alias)))(FXSO.Product.LastDatePrice.Alias)
             End If
         Finally
             PriceRWL.ReleaseReaderLock()
@@ -243,14 +243,14 @@ Public Class CurrencyFunction
     Public Function GetLotEndPrice(ByVal i As Integer, ByVal AssisstPrice As Decimal) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            If dt.Rows(i)(Product.CrossProduct.Alias) = "" Then
-                If dt.Rows(i)(Product.Isdirect.Alias) Then
+            If dt.Rows(i)(FXSO.Product.CrossProduct.Alias) = "" Then
+                If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
                     Return 1
                 Else
                     Return AssisstPrice
                 End If
             Else
-                Return dt.Rows(GetProductIndex(dt.Rows(i)(Product.CrossProduct.Alias)))(Product.LastDatePrice.Alias)
+                Return dt.Rows(GetProductIndex(dt.Rows(i)(FXSO.Product.CrossProduct.Alias)))(FXSO.Product.LastDatePrice.Alias)
             End If
         Finally
             PriceRWL.ReleaseReaderLock()
@@ -260,7 +260,7 @@ Public Class CurrencyFunction
     Public Function GetHighPrice(ByVal j As Integer) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(j)(Product.DayHighPrice.Alias)
+            Return dt.Rows(j)(FXSO.Product.DayHighPrice.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -268,7 +268,7 @@ Public Class CurrencyFunction
     Public Function GetLowPrice(ByVal j As Integer) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(j)(Product.DayLowPrice.Alias)
+            Return dt.Rows(j)(FXSO.Product.DayLowPrice.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -282,7 +282,7 @@ Public Class CurrencyFunction
     Friend Function ProductIndexToGroupIndex(ByVal pi As Integer, ByVal ps As DataTable) As Integer
         With ps
             For p As Integer = 0 To .Rows.Count - 1
-                If .Rows(p)(GroupSetting.Product.Alias) = dt.Rows(pi)(Product.ProductName.Alias) Then
+                If .Rows(p)(FXSO.GroupSetting.Product.Alias) = dt.Rows(pi)(FXSO.Product.ProductName.Alias) Then
                     Return p
                 End If
             Next
@@ -359,7 +359,7 @@ Public Class CurrencyFunction
         Try
 
             Dim NowSpecialCaseGroupSettingDT As DataTable = Nothing
-            Dim Spread As Integer = PS.Rows(ProductIndexToGroupIndex(j, PS))(GroupSetting.Spread.Alias)
+            Dim Spread As Integer = PS.Rows(ProductIndexToGroupIndex(j, PS))(FXSO.GroupSetting.Spread.Alias)
             ' The setting read as NotUseSpecialCaseGroup comes from the key "UseSelfGroup";
             ' when it is True the special-case tables are skipped entirely.
             If Not NotUseSpecialCaseGroup Then
@@ -369,7 +369,7 @@ Public Class CurrencyFunction
                 ' that lacks this product throws from ProductIndexToGroupIndex.
                 For p As Integer = 0 To SpecialCaseGroupSettingName.Length - 1
                     If ns = SpecialCaseGroupSettingName(p) Then
-                        Spread += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(j, SpecialCaseGroupSettingDT(p)))(SpecialCaseGroupSetting.Spread.Alias)
+                        Spread += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(j, SpecialCaseGroupSettingDT(p)))(FXSO.SpecialCaseGroupSetting.Spread.Alias)
                     End If
                 Next
             End If
@@ -400,13 +400,13 @@ Public Class CurrencyFunction
                 ' than added, so when several names match, the last one wins.
                 For p As Integer = 0 To SpecialCaseGroupSettingName.Length - 1
                     If ns = SpecialCaseGroupSettingName(p) Then
-                        SpeicalCaseGroupMarkup = SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(j, SpecialCaseGroupSettingDT(p)))(SpecialCaseGroupSetting.MarkUp.Alias)
+                        SpeicalCaseGroupMarkup = SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(j, SpecialCaseGroupSettingDT(p)))(FXSO.SpecialCaseGroupSetting.MarkUp.Alias)
                     End If
                 Next
             End If
 
-            Dim ReturnValue As Decimal = AddCurrencyPoint(j, sp, dt.Rows(j)(Product.MarkUp.Alias))
-            ReturnValue = AddCurrencyPoint(j, ReturnValue, PS.Rows(ProductIndexToGroupIndex(j, PS))(GroupSetting.MarkUp.Alias))
+            Dim ReturnValue As Decimal = AddCurrencyPoint(j, sp, dt.Rows(j)(FXSO.Product.MarkUp.Alias))
+            ReturnValue = AddCurrencyPoint(j, ReturnValue, PS.Rows(ProductIndexToGroupIndex(j, PS))(FXSO.GroupSetting.MarkUp.Alias))
             ReturnValue = AddCurrencyPoint(j, ReturnValue, SpeicalCaseGroupMarkup)
 
             Return ReturnValue
@@ -456,9 +456,9 @@ Public Class CurrencyFunction
         Try
             Dim PS As DataTable = GetGroup()
             If HighLow Then
-                Return CalculatePrice(j, GetHighPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(GroupSetting.Spread.Alias) + dt.Rows(j)(Product.HighSpread.Alias), buyorsell)
+                Return CalculatePrice(j, GetHighPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(FXSO.GroupSetting.Spread.Alias) + dt.Rows(j)(FXSO.Product.HighSpread.Alias), buyorsell)
             Else
-                Return CalculatePrice(j, GetLowPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(GroupSetting.Spread.Alias) + dt.Rows(j)(Product.LowSpread.Alias), buyorsell)
+                Return CalculatePrice(j, GetLowPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(FXSO.GroupSetting.Spread.Alias) + dt.Rows(j)(FXSO.Product.LowSpread.Alias), buyorsell)
             End If
         Finally
             PriceRWL.ReleaseReaderLock()
@@ -476,9 +476,9 @@ Public Class CurrencyFunction
         Try
             Dim PS As DataTable = GetGroup(PN)
             If HighLow Then
-                Return CalculatePrice(j, GetHighPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(GroupSetting.Spread.Alias) + dt.Rows(j)(Product.HighSpread.Alias), buyorsell)
+                Return CalculatePrice(j, GetHighPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(FXSO.GroupSetting.Spread.Alias) + dt.Rows(j)(FXSO.Product.HighSpread.Alias), buyorsell)
             Else
-                Return CalculatePrice(j, GetLowPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(GroupSetting.Spread.Alias) + dt.Rows(j)(Product.LowSpread.Alias), buyorsell)
+                Return CalculatePrice(j, GetLowPrice(j), PS.Rows(ProductIndexToGroupIndex(j, PS))(FXSO.GroupSetting.Spread.Alias) + dt.Rows(j)(FXSO.Product.LowSpread.Alias), buyorsell)
             End If
         Finally
             PriceRWL.ReleaseReaderLock()
@@ -577,7 +577,7 @@ Public Class CurrencyFunction
     Public Function DigitNum(ByVal cur As Integer) As Integer
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.Digit.Alias)
+            Return dt.Rows(cur)(FXSO.Product.Digit.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -593,17 +593,17 @@ Public Class CurrencyFunction
             Dim PriceRate As Decimal
             ' An empty CrossProduct means the product converts by itself. A non-empty one
             ' names the product whose LastDatePrice gives the rate.
-            If dt.Rows(i)(Product.CrossProduct.Alias) = "" Then
-                If dt.Rows(i)(Product.Isdirect.Alias) Then
+            If dt.Rows(i)(FXSO.Product.CrossProduct.Alias) = "" Then
+                If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
                     PriceRate = 1
                 Else
                     PriceRate = 1 / dt.Rows(i)(PriceAlias)
                 End If
             Else
-                PriceRate = GetRate(GetProductIndex(dt.Rows(i)(Product.CrossProduct.Alias)))
+                PriceRate = GetRate(GetProductIndex(dt.Rows(i)(FXSO.Product.CrossProduct.Alias)))
             End If
 
-            Return PriceRate * dt.Rows(i)(Product.ContractSize.Alias) / (10 ^ CDbl(dt.Rows(i)(Product.Digit.Alias)))
+            Return PriceRate * dt.Rows(i)(FXSO.Product.ContractSize.Alias) / (10 ^ CDbl(dt.Rows(i)(FXSO.Product.Digit.Alias)))
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -617,17 +617,17 @@ Public Class CurrencyFunction
         PriceRWL.AcquireReaderLock(-1)
         Try
             Dim PriceRate As Decimal
-            If dt.Rows(i)(Product.CrossProduct.Alias) = "" Then
-                If dt.Rows(i)(Product.Isdirect.Alias) Then
+            If dt.Rows(i)(FXSO.Product.CrossProduct.Alias) = "" Then
+                If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
                     PriceRate = 1
                 Else
                     PriceRate = 1 / AssisstPrice
                 End If
             Else
-                PriceRate = GetRate(GetProductIndex(dt.Rows(i)(Product.CrossProduct.Alias)))
+                PriceRate = GetRate(GetProductIndex(dt.Rows(i)(FXSO.Product.CrossProduct.Alias)))
             End If
 
-            Return PriceRate * dt.Rows(i)(Product.ContractSize.Alias) / (10 ^ CDbl(dt.Rows(i)(Product.Digit.Alias)))
+            Return PriceRate * dt.Rows(i)(FXSO.Product.ContractSize.Alias) / (10 ^ CDbl(dt.Rows(i)(FXSO.Product.Digit.Alias)))
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -639,10 +639,10 @@ Public Class CurrencyFunction
     Friend Function GetRate(ByVal i As Integer) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            If dt.Rows(i)(Product.Isdirect.Alias) Then
-                Return dt.Rows(i)(Product.LastDatePrice.Alias)
+            If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
+                Return dt.Rows(i)(FXSO.Product.LastDatePrice.Alias)
             Else
-                Return 1 / dt.Rows(i)(Product.LastDatePrice.Alias)
+                Return 1 / dt.Rows(i)(FXSO.Product.LastDatePrice.Alias)
             End If
         Finally
             PriceRWL.ReleaseReaderLock()
@@ -654,7 +654,7 @@ Public Class CurrencyFunction
     Friend Function GetRate(ByVal i As Integer, ByVal CrossPrice As Decimal) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            If dt.Rows(i)(Product.Isdirect.Alias) Then
+            If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
                 Return CrossPrice
             Else
                 Return 1 / CrossPrice
@@ -676,27 +676,27 @@ Public Class CurrencyFunction
             If buyorsell Then
                 ' idt is indexed by product row, so interest table rows must line up row for
                 ' row with the product table dt.
-                CurrentInterest = idt.Rows(i)(InterestRate.BuyInterest.Alias)
+                CurrentInterest = idt.Rows(i)(FXSO.InterestRate.BuyInterest.Alias)
             Else
-                CurrentInterest = idt.Rows(i)(InterestRate.SellInterest.Alias)
+                CurrentInterest = idt.Rows(i)(FXSO.InterestRate.SellInterest.Alias)
             End If
 
             ' Direct product: price times rate. Neither direct nor crossed: the rate alone,
             ' with no price. Crossed: price converted through the cross product, using
             ' LotsPrice as that product's price.
-            If dt.Rows(i)(Product.CrossProduct.Alias) = "" Then
-                If dt.Rows(i)(Product.Isdirect.Alias) Then
+            If dt.Rows(i)(FXSO.Product.CrossProduct.Alias) = "" Then
+                If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
                     BasePrice = price * CurrentInterest
                 Else
                     BasePrice = 1 * CurrentInterest
                 End If
             Else
-                BasePrice = price * GetRate(GetProductIndex(dt.Rows(i)(Product.CrossProduct.Alias)), LotsPrice) * CurrentInterest
+                BasePrice = price * GetRate(GetProductIndex(dt.Rows(i)(FXSO.Product.CrossProduct.Alias)), LotsPrice) * CurrentInterest
             End If
 
             ' Example: direct, price 1.2, rate 2, ContractSize 100000 gives 2.4 / 360 * 100000
             ' / 100 = 6.6667 for one lot, which the rounding below turns into 6.67.
-            Dim Interest1Lots As Decimal = BasePrice / 360 * dt.Rows(i)(Product.ContractSize.Alias) / 100
+            Dim Interest1Lots As Decimal = BasePrice / 360 * dt.Rows(i)(FXSO.Product.ContractSize.Alias) / 100
             ' The weekday comes from the SystemDate setting, not the machine clock. Friday
             ' charges three days.
             If SystemDate.DayOfWeek = DayOfWeek.Friday Then
@@ -716,9 +716,9 @@ Public Class CurrencyFunction
         Return GetInterest(Ri, buyorsell, price, LotsPrice, lots, idt)
     End Function
     Public Function GetInterest(ByVal dr As DataRow, ByVal Interest As DataTable) As Decimal
-        Dim Ri As Integer = GetProductIndex(dr(Transaction.Product.Alias))
+        Dim Ri As Integer = GetProductIndex(dr(FXSO.Transaction.Product.Alias))
 
-        Return GetInterest(Ri, dr(Transaction.BuyorSell.Alias), dr(Transaction.Price.Alias), dr(Transaction.LotsPrice.Alias), dr(Transaction.NonSettledLots.Alias), Interest)
+        Return GetInterest(Ri, dr(FXSO.Transaction.BuyorSell.Alias), dr(FXSO.Transaction.Price.Alias), dr(FXSO.Transaction.LotsPrice.Alias), dr(FXSO.Transaction.NonSettledLots.Alias), Interest)
     End Function
     Public Function GetInterest(ByVal dr As DataRow, ByVal Interest As String) As Decimal
         Return GetInterest(dr, GetInterestGroup(Interest))
@@ -732,7 +732,7 @@ Public Class CurrencyFunction
         PriceRWL.AcquireReaderLock(-1)
         Try
             For di As Integer = 0 To dt.Rows.Count - 1
-                If dt.Rows(di)(Product.ProductName.Alias) = cur Then Return di
+                If dt.Rows(di)(FXSO.Product.ProductName.Alias) = cur Then Return di
             Next
             Return -1
         Finally
@@ -746,50 +746,50 @@ Public Class CurrencyFunction
     ''' 1.2300, last deal 1.2345, point value 10 gives 45 * 2 * 10 = 900.
     ''' </summary>
     Public Function GetPandLDirectlyFromLastDeal(ByVal dr As DataRow) As Decimal
-        Dim Ri As Integer = GetProductIndex(dr(Transaction.Product.Alias))
+        Dim Ri As Integer = GetProductIndex(dr(FXSO.Transaction.Product.Alias))
         Dim Lots As Decimal
-        Dim LastDealPrice As Decimal = GetPriceForLastDeal(dr(Transaction.Product.Alias))
+        Dim LastDealPrice As Decimal = GetPriceForLastDeal(dr(FXSO.Transaction.Product.Alias))
         Lots = GetLotValueSpecial(Ri, LastDealPrice)
 
         Dim Pandl As Decimal
-        If dr(Transaction.BuyorSell.Alias) Then '买入
-            Pandl = Different(Ri, LastDealPrice, dr(Transaction.Price.Alias)) * dr(Transaction.NonSettledLots.Alias) * Lots
+        If dr(FXSO.Transaction.BuyorSell.Alias) Then '买入
+            Pandl = Different(Ri, LastDealPrice, dr(FXSO.Transaction.Price.Alias)) * dr(FXSO.Transaction.NonSettledLots.Alias) * Lots
         Else
-            Pandl = Different(Ri, LastDealPrice, dr(Transaction.Price.Alias)) * -dr(Transaction.NonSettledLots.Alias) * Lots
+            Pandl = Different(Ri, LastDealPrice, dr(FXSO.Transaction.Price.Alias)) * -dr(FXSO.Transaction.NonSettledLots.Alias) * Lots
         End If
 
         ' Ceiling to the cent, the same rounding as interest, so losses round toward zero.
         Return Math.Ceiling(CDbl(Pandl * 100)) / 100
     End Function
     Public Function GetPandLDirectlyFromCalculate(ByVal dr As DataRow) As Decimal
-        Dim Ri As Integer = GetProductIndex(dr(Transaction.Product.Alias))
+        Dim Ri As Integer = GetProductIndex(dr(FXSO.Transaction.Product.Alias))
         Dim Lots As Decimal
         Dim CalculatePrice As Decimal = GetPriceForCalculate(Ri)
         Lots = GetLotValueSpecial(Ri, CalculatePrice)
 
         Dim Pandl As Decimal
-        If dr(Transaction.BuyorSell.Alias) Then '买入
-            Pandl = Different(Ri, CalculatePrice, dr(Transaction.Price.Alias)) * dr(Transaction.NonSettledLots.Alias) * Lots
+        If dr(FXSO.Transaction.BuyorSell.Alias) Then '买入
+            Pandl = Different(Ri, CalculatePrice, dr(FXSO.Transaction.Price.Alias)) * dr(FXSO.Transaction.NonSettledLots.Alias) * Lots
         Else
-            Pandl = Different(Ri, CalculatePrice, dr(Transaction.Price.Alias)) * -dr(Transaction.NonSettledLots.Alias) * Lots
+            Pandl = Different(Ri, CalculatePrice, dr(FXSO.Transaction.Price.Alias)) * -dr(FXSO.Transaction.NonSettledLots.Alias) * Lots
         End If
 
         Return Math.Ceiling(CDbl(Pandl * 100)) / 100
     End Function
 
     Public Function GetPandLFromMarket(ByVal dr As DataRow, ByVal ps As DataTable) As Decimal
-        Dim Ri As Integer = GetProductIndex(dr(Transaction.Product.Alias))
+        Dim Ri As Integer = GetProductIndex(dr(FXSO.Transaction.Product.Alias))
         Dim Lots As Decimal
         ' A position is valued at the closing side of the market: a buy at the sell quote and
         ' a sell at the buy quote, markups and spread included.
-        Dim Price As Decimal = GetBuySellPrice(Ri, Not dr(Transaction.BuyorSell.Alias), ps)
+        Dim Price As Decimal = GetBuySellPrice(Ri, Not dr(FXSO.Transaction.BuyorSell.Alias), ps)
         Lots = GetLotValueSpecial(Ri, Price)
 
         Dim Pandl As Decimal
-        If dr(Transaction.BuyorSell.Alias) Then '买入
-            Pandl = Different(Ri, Price, dr(Transaction.Price.Alias)) * dr(Transaction.NonSettledLots.Alias) * Lots
+        If dr(FXSO.Transaction.BuyorSell.Alias) Then '买入
+            Pandl = Different(Ri, Price, dr(FXSO.Transaction.Price.Alias)) * dr(FXSO.Transaction.NonSettledLots.Alias) * Lots
         Else
-            Pandl = Different(Ri, Price, dr(Transaction.Price.Alias)) * -dr(Transaction.NonSettledLots.Alias) * Lots
+            Pandl = Different(Ri, Price, dr(FXSO.Transaction.Price.Alias)) * -dr(FXSO.Transaction.NonSettledLots.Alias) * Lots
         End If
 
         Return Math.Ceiling(CDbl(Pandl * 100)) / 100
@@ -813,7 +813,7 @@ Public Class CurrencyFunction
             ' In client mode the only name accepted is the client's own group name; any other
             ' name throws, and GetClientDR() requires ClientDT to have exactly one row.
             If UserProductSettingDT IsNot Nothing Then
-                If GetClientDR()(clientUser.GroupName.Alias) <> UserGroup Then Throw New Exception("you should not use this function if you already give the UserProductSettingDT when construct")
+                If GetClientDR()(FXSO.clientUser.GroupName.Alias) <> UserGroup Then Throw New Exception("you should not use this function if you already give the UserProductSettingDT when construct")
                 Return UserProductSettingDT
             End If
 
@@ -833,7 +833,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.TimeOut.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.TimeOut.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -842,7 +842,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.AutoAcceptDealLots.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AutoAcceptDealLots.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -851,7 +851,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.AllowOneDayLimitOrder.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowOneDayLimitOrder.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -860,7 +860,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.AllowOneWeekLimitOrder.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowOneWeekLimitOrder.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -869,7 +869,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.AllowLimitOrder.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowLimitOrder.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -878,7 +878,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.AllowAdvancedLimitOrder.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowAdvancedLimitOrder.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -887,7 +887,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.AllowPositionLock.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowPositionLock.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -897,7 +897,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.LotsMultiplier.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.LotsMultiplier.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -906,7 +906,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.MaxLotsPerDeal.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MaxLotsPerDeal.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -915,7 +915,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.MinLotsPerDeal.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MinLotsPerDeal.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -924,7 +924,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.LimitOrderMaxAcceptRange.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.LimitOrderMaxAcceptRange.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -933,9 +933,9 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Dim GroupMarkup As Integer = PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.LimitOrderMinAcceptRangeMarkUp.Alias)
+            Dim GroupMarkup As Integer = PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.LimitOrderMinAcceptRangeMarkUp.Alias)
             ' The range is the product's base value plus the group's markup, both in points.
-            Return dt.Rows(ProductIndex)(Product.LimitOrderMinAcceptRange.Alias) + GroupMarkup
+            Return dt.Rows(ProductIndex)(FXSO.Product.LimitOrderMinAcceptRange.Alias) + GroupMarkup
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -944,10 +944,10 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Dim GroupMarkup As Integer = PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.StopLimitAcceptRangeMarkUp.Alias)
+            Dim GroupMarkup As Integer = PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.StopLimitAcceptRangeMarkUp.Alias)
             ' The product's base range plus the group's markup, as for
             ' LimitOrderMinAcceptRange.
-            Return dt.Rows(ProductIndex)(Product.StopLimitAcceptRange.Alias) + GroupMarkup
+            Return dt.Rows(ProductIndex)(FXSO.Product.StopLimitAcceptRange.Alias) + GroupMarkup
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -957,7 +957,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.MarginRequiredPerLot.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MarginRequiredPerLot.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -965,7 +965,7 @@ Public Class CurrencyFunction
     Public Function GetGroupMarginRequiredPerLot(ByVal UserGroup As DataTable, ByVal ProductIndex As Integer) As Integer
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
-            Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(GroupSetting.MarginRequiredPerLot.Alias)
+            Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(FXSO.GroupSetting.MarginRequiredPerLot.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -975,7 +975,7 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
-            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(GroupSetting.MarginRequiredPerLockLot.Alias)
+            Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MarginRequiredPerLockLot.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -983,7 +983,7 @@ Public Class CurrencyFunction
     Public Function GetGroupMarginRequiredPerLockLot(ByVal UserGroup As DataTable, ByVal ProductIndex As Integer) As Integer
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
-            Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(GroupSetting.MarginRequiredPerLockLot.Alias)
+            Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(FXSO.GroupSetting.MarginRequiredPerLockLot.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -991,7 +991,7 @@ Public Class CurrencyFunction
     Public Function GetGroupMarkup(ByVal UserGroup As DataTable, ByVal ProductIndex As Integer) As Integer
         GroupSettingRWL.AcquireReaderLock(-1)
         Try
-            Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(GroupSetting.MarkUp.Alias)
+            Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(FXSO.GroupSetting.MarkUp.Alias)
         Finally
             GroupSettingRWL.ReleaseReaderLock()
         End Try
@@ -1005,7 +1005,7 @@ Public Class CurrencyFunction
         PriceRWL.AcquireReaderLock(-1)
         Dim ProductName As String
         Try
-            ProductName = dt.Rows(ProductIndex)(Product.ProductName.Alias)
+            ProductName = dt.Rows(ProductIndex)(FXSO.Product.ProductName.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1014,7 +1014,7 @@ Public Class CurrencyFunction
         Try
             With UserGroup
                 For p As Integer = 0 To .Rows.Count - 1
-                    If .Rows(p)(GroupSetting.Product.Alias) = ProductName Then
+                    If .Rows(p)(FXSO.GroupSetting.Product.Alias) = ProductName Then
                         Return True
                     End If
                 Next
@@ -1078,13 +1078,13 @@ Public Class CurrencyFunction
         SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup()
-            Dim Value As Integer = PS.Rows(ProductIndexToGroupIndex(cur, PS))(GroupSetting.Safe.Alias)
+            Dim Value As Integer = PS.Rows(ProductIndexToGroupIndex(cur, PS))(FXSO.GroupSetting.Safe.Alias)
 
             If Not NotUseSpecialCaseGroup Then
                 Dim ns As String = NowSpecialCaseGroup
                 For p As Integer = 0 To SpecialCaseGroupSettingName.Length - 1
                     If ns = SpecialCaseGroupSettingName(p) Then
-                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(SpecialCaseGroupSetting.Safe.Alias)
+                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(FXSO.SpecialCaseGroupSetting.Safe.Alias)
                     End If
                 Next
             End If
@@ -1098,13 +1098,13 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
         Try
-            Dim Value As Integer = GT.Rows(ProductIndexToGroupIndex(cur, GT))(GroupSetting.Safe.Alias)
+            Dim Value As Integer = GT.Rows(ProductIndexToGroupIndex(cur, GT))(FXSO.GroupSetting.Safe.Alias)
 
             If Not NotUseSpecialCaseGroup Then
                 Dim ns As String = NowSpecialCaseGroup
                 For p As Integer = 0 To SpecialCaseGroupSettingName.Length - 1
                     If ns = SpecialCaseGroupSettingName(p) Then
-                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(SpecialCaseGroupSetting.Safe.Alias)
+                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(FXSO.SpecialCaseGroupSetting.Safe.Alias)
                     End If
                 Next
             End If
@@ -1122,13 +1122,13 @@ Public Class CurrencyFunction
         SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
         Try
             Dim PS As DataTable = GetGroup()
-            Dim Value As Integer = PS.Rows(ProductIndexToGroupIndex(cur, PS))(GroupSetting.TimeOut.Alias)
+            Dim Value As Integer = PS.Rows(ProductIndexToGroupIndex(cur, PS))(FXSO.GroupSetting.TimeOut.Alias)
 
             If Not NotUseSpecialCaseGroup Then
                 Dim ns As String = NowSpecialCaseGroup
                 For p As Integer = 0 To SpecialCaseGroupSettingName.Length - 1
                     If ns = SpecialCaseGroupSettingName(p) Then
-                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(SpecialCaseGroupSetting.TimeOut.Alias)
+                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(FXSO.SpecialCaseGroupSetting.TimeOut.Alias)
                     End If
                 Next
             End If
@@ -1142,13 +1142,13 @@ Public Class CurrencyFunction
         GroupSettingRWL.AcquireReaderLock(-1)
         SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
         Try
-            Dim Value As Integer = GT.Rows(ProductIndexToGroupIndex(cur, GT))(GroupSetting.TimeOut.Alias)
+            Dim Value As Integer = GT.Rows(ProductIndexToGroupIndex(cur, GT))(FXSO.GroupSetting.TimeOut.Alias)
 
             If Not NotUseSpecialCaseGroup Then
                 Dim ns As String = NowSpecialCaseGroup
                 For p As Integer = 0 To SpecialCaseGroupSettingName.Length - 1
                     If ns = SpecialCaseGroupSettingName(p) Then
-                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(SpecialCaseGroupSetting.TimeOut.Alias)
+                        Value += SpecialCaseGroupSettingDT(p).Rows(ProductIndexToGroupIndex(cur, SpecialCaseGroupSettingDT(p)))(FXSO.SpecialCaseGroupSetting.TimeOut.Alias)
                     End If
                 Next
             End If
@@ -1164,7 +1164,7 @@ Public Class CurrencyFunction
     Public Function GetProductMarkUp(ByVal cur As String) As Integer
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.MarkUp.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.MarkUp.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1173,7 +1173,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowDeal(ByVal cur As String) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.AllowDeal.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowDeal.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1181,7 +1181,7 @@ Public Class CurrencyFunction
     Public Function GetProductBackOfficeAllowDeal(ByVal cur As String) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.BackOfficeAllowDeal.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.BackOfficeAllowDeal.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1189,7 +1189,7 @@ Public Class CurrencyFunction
     Public Function GetProductAutoAcceptDealLots(ByVal cur As String) As Decimal
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.AutoAcceptDealLots.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AutoAcceptDealLots.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1197,7 +1197,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowPositionLock(ByVal cur As String) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.AllowPositionLock.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowPositionLock.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1205,7 +1205,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowLimitOrder(ByVal cur As String) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.AllowLimitOrder.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1213,7 +1213,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowAdvancedLimitOrder(ByVal cur As String) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.AllowAdvancedLimitOrder.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowAdvancedLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1221,7 +1221,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowOneDayLimitOrder(ByVal cur As String) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.AllowOneDayLimitOrder.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowOneDayLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1229,7 +1229,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowOneWeekLimitOrder(ByVal cur As String) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.AllowOneWeekLimitOrder.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowOneWeekLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1237,7 +1237,7 @@ Public Class CurrencyFunction
     Public Function GetProductDealAcceptRange(ByVal cur As String) As Integer
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(GetProductIndex(cur))(Product.DealAcceptRange.Alias)
+            Return dt.Rows(GetProductIndex(cur))(FXSO.Product.DealAcceptRange.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1246,7 +1246,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowDeal(ByVal cur As Integer) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.AllowDeal.Alias)
+            Return dt.Rows(cur)(FXSO.Product.AllowDeal.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1254,7 +1254,7 @@ Public Class CurrencyFunction
     Public Function GetProductBackOfficeAllowDeal(ByVal cur As Integer) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.BackOfficeAllowDeal.Alias)
+            Return dt.Rows(cur)(FXSO.Product.BackOfficeAllowDeal.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1262,7 +1262,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowPositionLock(ByVal cur As Integer) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.AllowPositionLock.Alias)
+            Return dt.Rows(cur)(FXSO.Product.AllowPositionLock.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1270,7 +1270,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowLimitOrder(ByVal cur As Integer) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.AllowLimitOrder.Alias)
+            Return dt.Rows(cur)(FXSO.Product.AllowLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1278,7 +1278,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowAdvancedLimitOrder(ByVal cur As Integer) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.AllowAdvancedLimitOrder.Alias)
+            Return dt.Rows(cur)(FXSO.Product.AllowAdvancedLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1286,7 +1286,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowOneDayLimitOrder(ByVal cur As Integer) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.AllowOneDayLimitOrder.Alias)
+            Return dt.Rows(cur)(FXSO.Product.AllowOneDayLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1294,7 +1294,7 @@ Public Class CurrencyFunction
     Public Function GetProductAllowOneWeekLimitOrder(ByVal cur As Integer) As Boolean
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.AllowOneWeekLimitOrder.Alias)
+            Return dt.Rows(cur)(FXSO.Product.AllowOneWeekLimitOrder.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1302,7 +1302,7 @@ Public Class CurrencyFunction
     Public Function GetProductDealAcceptRange(ByVal cur As Integer) As Integer
         PriceRWL.AcquireReaderLock(-1)
         Try
-            Return dt.Rows(cur)(Product.DealAcceptRange.Alias)
+            Return dt.Rows(cur)(FXSO.Product.DealAcceptRange.Alias)
         Finally
             PriceRWL.ReleaseReaderLock()
         End Try
@@ -1310,13 +1310,13 @@ Public Class CurrencyFunction
 #End Region
 
     ''' <summary>
-    ''' SystemSetting.GetValue returns an untyped value, and each property converts it to its
+    ''' FXSO.SystemSetting.GetValue returns an untyped value, and each property converts it to its
     ''' own declared type.
     ''' </summary>
     Private Function GetValue(ByVal s As String)
         SystemSettingRWL.AcquireReaderLock(-1)
         Try
-            Return SystemSetting.GetValue(s, SystemSettingDT)
+            Return FXSO.SystemSetting.GetValue(s, SystemSettingDT)
         Finally
             SystemSettingRWL.ReleaseReaderLock()
         End Try
@@ -1455,11 +1455,11 @@ Public Class CurrencyFunction
         Dim Value1 As Decimal, Value2 As Decimal
         If username = "" Then
             Value1 = GetGroupLotsMultiplier("", 0)
-            Value2 = GetClientDR()(clientUser.LotsMultiplier.Alias)
+            Value2 = GetClientDR()(FXSO.clientUser.LotsMultiplier.Alias)
         Else
             Dim DR As DataRow = GetClientDR(username)
-            Value1 = GetGroupLotsMultiplier(DR(clientUser.GroupName.Alias), 0)
-            Value2 = DR(clientUser.LotsMultiplier.Alias)
+            Value1 = GetGroupLotsMultiplier(DR(FXSO.clientUser.GroupName.Alias), 0)
+            Value2 = DR(FXSO.clientUser.LotsMultiplier.Alias)
         End If
         If Value1 > Value2 Then Return Value1
         Return Value2
@@ -1471,11 +1471,11 @@ Public Class CurrencyFunction
         Dim Value1 As Decimal, Value2 As Decimal
         If username = "" Then
             Value1 = GetGroupAutoAcceptDealLots("", ProductIndex)
-            Value2 = GetClientDR()(clientUser.LotsAutoAccept.Alias)
+            Value2 = GetClientDR()(FXSO.clientUser.LotsAutoAccept.Alias)
         Else
             Dim DR As DataRow = GetClientDR(username)
-            Value1 = GetGroupAutoAcceptDealLots(GetClientDR(username)(clientUser.GroupName.Alias), ProductIndex)
-            Value2 = DR(clientUser.LotsAutoAccept.Alias)
+            Value1 = GetGroupAutoAcceptDealLots(GetClientDR(username)(FXSO.clientUser.GroupName.Alias), ProductIndex)
+            Value2 = DR(FXSO.clientUser.LotsAutoAccept.Alias)
         End If
         If Value1 < Value2 Then Return Value1
         Return Value2
@@ -1487,11 +1487,11 @@ Public Class CurrencyFunction
         Dim Value1 As Decimal, Value2 As Decimal
         If username = "" Then
             Value1 = GetGroupMaxLotsPerDeal("", 0)
-            Value2 = GetClientDR()(clientUser.MaxLotsPerDeal.Alias)
+            Value2 = GetClientDR()(FXSO.clientUser.MaxLotsPerDeal.Alias)
         Else
             Dim DR As DataRow = GetClientDR(username)
-            Value1 = GetGroupMaxLotsPerDeal(DR(clientUser.GroupName.Alias), 0)
-            Value2 = DR(clientUser.MaxLotsPerDeal.Alias)
+            Value1 = GetGroupMaxLotsPerDeal(DR(FXSO.clientUser.GroupName.Alias), 0)
+            Value2 = DR(FXSO.clientUser.MaxLotsPerDeal.Alias)
         End If
         If Value1 > Value2 Then Return Value2
         Return Value1
@@ -1503,7 +1503,7 @@ Public Class CurrencyFunction
         If username = "" Then
             Return GetGroupMinLotsPerDeal("", ProductIndex)
         Else
-            Return GetGroupMinLotsPerDeal(GetClientDR(username)(clientUser.GroupName.Alias), ProductIndex)
+            Return GetGroupMinLotsPerDeal(GetClientDR(username)(FXSO.clientUser.GroupName.Alias), ProductIndex)
         End If
     End Function
     ''' <summary>
@@ -1518,7 +1518,7 @@ Public Class CurrencyFunction
             ClientRWL.AcquireReaderLock(-1)
             Try
                 For i As Integer = 0 To ClientDT.Rows.Count - 1
-                    If ClientDT.Rows(i)(clientUser.User_id.Alias) = username Then Return ClientDT.Rows(i)
+                    If ClientDT.Rows(i)(FXSO.clientUser.User_id.Alias) = username Then Return ClientDT.Rows(i)
                 Next
             Finally
                 ClientRWL.ReleaseReaderLock()

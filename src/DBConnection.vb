@@ -17,8 +17,8 @@ Public Class DBconnection
     Public DT As Silverlight.DataTable
     Public UnexpectedError As String = ""
     Public Err As ISError
-    Private Client As FXClientProcess
-    Sub New(ByVal C As FXClientProcess, Optional ByVal OldRequestRubbishNow As Boolean = True)
+    Private Client As FXProcessLoginAndRC
+    Sub New(ByVal C As FXProcessLoginAndRC, Optional ByVal OldRequestRubbishNow As Boolean = True)
         Me.Client = C
         DBVersion = New DatabaseVersion(DatabaseType.AccessV)
     End Sub

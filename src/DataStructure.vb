@@ -4,28 +4,28 @@ Imports FXClientUDLL.SF
 Public Class LimitOrder
     Inherits ISTable
 
-    Public LimitOrderNumber As New ISNumber(SF.LimitOrderNumber(L), Me, NumberType.LongNumber, False, "0", False, True, False, False)
-    Public User_id As New ISString(SF.User_id(L), Me, "", False, False, True, True)
-    Public Product As New ISString(SF.Product(L), Me, "", False, False, True, True)
-    Public BuyorSell As New ISBoolean(SF.BuyOrSell(L), Me, "", False, False)
-    Public UpperLimit As New ISNumber(SF.UpperLimitPrice(L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
-    Public LowerLimit As New ISNumber(SF.LowerLimitPrice(L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
-    Public StopProfitLimit As New ISNumber(SF.StopProfit(L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
-    Public StopLossLimit As New ISNumber(SF.StopLoss(L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
-    Public FinalTransactionNumber As New ISNumber(SF.TransactionNumber(L), Me, NumberType.LongNumber, False, "0", True, False, False, False)
-    Public PliqTransactionNumber As New ISNumber(SF.PliqTransactionNumber(L), Me, NumberType.LongNumber, False, "0", True, False, False, False)
-    Public Lots As New ISNumber(SF.Lots(L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
-    Public PlaceDate As New ISDateTime(SF.PlaceDate(L), Me, True, "0", True, False)
-    Public UpdateDate As New ISDateTime(SF.UpdateDate(L), Me, True, "0", True, False)
-    Public ReachedDate1 As New ISDateTime(SF.ReachedDate1(L), Me, True, "0", True, False)
-    Public ReachedDate2 As New ISDateTime(SF.ReachedDate2(L), Me, True, "0", True, False)
-    Public ReachStatus As New ISEnumReachStatus(SF.ReachStatus(L), Me)
-    Public Duration As New ISEnumDuration(SF.Duration(L), Me)
-    Public LimitOrderType As New ISEnumAutoNewPliq(SF.LimitOrderType(L), Me)
-    Public DeleteDate As New ISDateTime(SF.DeleteDate(L), Me, True, "0", True, False)
+    Public LimitOrderNumber As New ISNumber(SF.LW.LimitOrderNumber(SF.LW.L), Me, NumberType.LongNumber, False, "0", False, True, False, False)
+    Public User_id As New ISString(SF.LW.User_id(SF.LW.L), Me, "", False, False, True, True)
+    Public Product As New ISString(SF.LW.Product(SF.LW.L), Me, "", False, False, True, True)
+    Public BuyorSell As New ISBoolean(SF.LW.BuyOrSell(SF.LW.L), Me, "", False, False)
+    Public UpperLimit As New ISNumber(SF.LW.UpperLimitPrice(SF.LW.L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
+    Public LowerLimit As New ISNumber(SF.LW.LowerLimitPrice(SF.LW.L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
+    Public StopProfitLimit As New ISNumber(SF.LW.StopProfit(SF.LW.L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
+    Public StopLossLimit As New ISNumber(SF.LW.StopLoss(SF.LW.L), Me, NumberType.DecimalNumber, False, "0", True, False, False, False)
+    Public FinalTransactionNumber As New ISNumber(SF.LW.TransactionNumber(SF.LW.L), Me, NumberType.LongNumber, False, "0", True, False, False, False)
+    Public PliqTransactionNumber As New ISNumber(SF.LW.PliqTransactionNumber(SF.LW.L), Me, NumberType.LongNumber, False, "0", True, False, False, False)
+    Public Lots As New ISNumber(SF.LW.Lots(SF.LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public PlaceDate As New ISDateTime(SF.LW.PlaceDate(SF.LW.L), Me, True, "0", True, False)
+    Public UpdateDate As New ISDateTime(SF.LW.UpdateDate(SF.LW.L), Me, True, "0", True, False)
+    Public ReachedDate1 As New ISDateTime(SF.LW.ReachedDate1(SF.LW.L), Me, True, "0", True, False)
+    Public ReachedDate2 As New ISDateTime(SF.LW.ReachedDate2(SF.LW.L), Me, True, "0", True, False)
+    Public ReachStatus As New ISEnumReachStatus(SF.LW.ReachStatus(SF.LW.L), Me)
+    Public Duration As New ISEnumDuration(SF.LW.Duration(SF.LW.L), Me)
+    Public LimitOrderType As New ISEnumAutoNewPliq(SF.LW.LimitOrderType(SF.LW.L), Me)
+    Public DeleteDate As New ISDateTime(SF.LW.DeleteDate(SF.LW.L), Me, True, "0", True, False)
     Public ForeignClientUser As New ClientUser(Nothing)
     Sub New(Optional ByVal ISys As QuabeTec.ISystem = Nothing)
-        MyBase.new(SF.LimitOrder(L), ISys)
+        MyBase.new(SF.LW.LimitOrder(SF.LW.L), ISys)
         ' Field initializers run after MyBase.new returns and before this line, so User_id and
         ' ForeignClientUser already exist here. The foreign table is added before names, aliases
         ' and activation, the same order as in every table in this file.
@@ -58,6 +58,10 @@ Public Class ISEnumReachStatus
         LowerProfit
     End Enum
 
+    Public Sub New(ByVal myCaptionname As String, ByVal aISTable As ISTable)
+        MyBase.New(myCaptionname, aISTable, ReachStatus.Pending.ToString, GetType(ReachStatus), New String()() {SF.LW.Pending, SF.LW.Upper, SF.LW.Lower, SF.LW.DeleteByClient, SF.LW.DeleteByDealer, SF.LW.DeleteByPliq, SF.LW.DeleteByServer, SF.LW.UpperLoss, SF.LW.UpperProfit, SF.LW.LowerLoss, SF.LW.LowerProfit})
+    End Sub
+
     Public Property EnumValue() As ReachStatus
         Get
             ' CType does no range check, so an integer outside 0 to 10 yields an unnamed
@@ -89,6 +93,10 @@ Public Class ISEnumDuration
         OneWeek
     End Enum
 
+    Public Sub New(ByVal myCaptionname As String, ByVal aISTable As ISTable)
+        MyBase.New(myCaptionname, aISTable, Duration.OneDay.ToString, GetType(Duration), New String()() {SF.LW.OneDay, SF.LW.OneWeek})
+    End Sub
+
     Public Property EnumValue() As Duration
         Get
             ' An integer other than 0 or 1 gives an unnamed Duration without raising an error.
@@ -107,16 +115,16 @@ End Class
 Public Class LoginLogoutRecordLog
     Inherits ISTable
 
-    Public ConnectionNumber As New ISNumber(SF.User_id(L), Me, NumberType.IntegerNumber, False, "0", False, False, False, False)
-    Public User_ID As New ISString(SF.User_id(L), Me, "", False, False, True, True)
-    Public UserType As New ISString(SF.UserType(L), Me, "", False, False, True, True)
-    Public InternetIP As New ISString(SF.InternetIP(L), Me, "", False, False, True, True)
-    Public RemoteIP As New ISString(SF.RemoteIP(L), Me, "", False, False, True, True)
-    Public EventType As New ISString(SF.Role(L), Me, "", False, False, True, True)
-    Public EventTime As New ISDateTime(SF.Date_(L), Me, True, "0", False, False)
-    Public EventDescription As New ISString(SF.Content(L), Me, "", False, False, True, True)
+    Public ConnectionNumber As New ISNumber(SF.LW.User_id(SF.LW.L), Me, NumberType.IntegerNumber, False, "0", False, False, False, False)
+    Public User_ID As New ISString(SF.LW.User_id(SF.LW.L), Me, "", False, False, True, True)
+    Public UserType As New ISString(SF.LW.UserType(SF.LW.L), Me, "", False, False, True, True)
+    Public InternetIP As New ISString(SF.LW.InternetIP(SF.LW.L), Me, "", False, False, True, True)
+    Public RemoteIP As New ISString(SF.LW.RemoteIP(SF.LW.L), Me, "", False, False, True, True)
+    Public EventType As New ISString(SF.LW.Role(SF.LW.L), Me, "", False, False, True, True)
+    Public EventTime As New ISDateTime(SF.LW.Date_(SF.LW.L), Me, True, "0", False, False)
+    Public EventDescription As New ISString(SF.LW.Content(SF.LW.L), Me, "", False, False, True, True)
     Sub New(Optional ByVal ISys As QuabeTec.ISystem = Nothing)
-        MyBase.new(SF.LoginLogoutRecordLog(L), ISys)
+        MyBase.new(SF.LW.LoginLogoutRecordLog(SF.LW.L), ISys)
         ' Unlike the other tables, no foreign table is added, so this table has no link to
         ' ClientUser.
         CTC(Me).GiveFieldNameAndAlias()
@@ -129,13 +137,13 @@ End Class
 Public Class MarginCutLots
     Inherits ISTable
 
-    Public User_id As New ISString(SF.User_id(L), Me, "", False, True, True, True)
-    Public Product As New ISString(SF.Product(L), Me, "", False, True, True, True)
+    Public User_id As New ISString(SF.LW.User_id(SF.LW.L), Me, "", False, True, True, True)
+    Public Product As New ISString(SF.LW.Product(SF.LW.L), Me, "", False, True, True, True)
 
-    Public BuyLots As New ISNumber(SF.BuyLots(L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
-    Public SellLots As New ISNumber(SF.SellLots(L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
-    Public NetLots As New ISNumber(SF.NetLots(L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
-    Public CutPrice As New ISNumber(SF.CutPrice(L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public BuyLots As New ISNumber(SF.LW.BuyLots(SF.LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public SellLots As New ISNumber(SF.LW.SellLots(SF.LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public NetLots As New ISNumber(SF.LW.NetLots(SF.LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public CutPrice As New ISNumber(SF.LW.CutPrice(SF.LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
 
     Public ForeignClientUser As New ClientUser(Nothing)
     Sub New(Optional ByVal ISys As QuabeTec.ISystem = Nothing)
@@ -154,14 +162,14 @@ End Class
 Public Class MessageToClient
     Inherits ISTable
 
-    Public MessageNumber As New ISNumber(SF.MessageNumber(L), Me, NumberType.LongNumber, False, "0", False, True, True, False)
-    Public User_id As New ISString(SF.User_id(L), Me, "", True, False, True, True)
-    Public Subject As New ISString(SF.Subject(L), Me, "", False, False, True, True)
-    Public MainText As New ISString(SF.MainText(L), Me, "", False, False, True, True)
-    Public SendDate As New ISDateTime(SF.SendDate(L), Me, True, "0", False, False)
+    Public MessageNumber As New ISNumber(SF.LW.MessageNumber(SF.LW.L), Me, NumberType.LongNumber, False, "0", False, True, True, False)
+    Public User_id As New ISString(SF.LW.User_id(SF.LW.L), Me, "", True, False, True, True)
+    Public Subject As New ISString(SF.LW.Subject(SF.LW.L), Me, "", False, False, True, True)
+    Public MainText As New ISString(SF.LW.MainText(SF.LW.L), Me, "", False, False, True, True)
+    Public SendDate As New ISDateTime(SF.LW.SendDate(SF.LW.L), Me, True, "0", False, False)
     Public ForeignClientUser As New ClientUser(Nothing)
     Sub New(Optional ByVal ISys As QuabeTec.ISystem = Nothing)
-        MyBase.new(SF.MessageToClient(L), ISys)
+        MyBase.new(SF.LW.MessageToClient(SF.LW.L), ISys)
         CTC(Me).AddForeignTable(ForeignClientUser, {User_id}, True, False)
         CTC(Me).GiveFieldNameAndAlias()
         CTC(Me).ActivateTables()
@@ -173,14 +181,14 @@ End Class
 Public Class News
     Inherits ISTable
 
-    Public NewsNumber As New ISNumber(SF.NewsNumber(L), Me, NumberType.LongNumber, False, "0", False, True, True, False)
-    Public Date_ As New ISDateTime(SF.Date_(L), Me, True, "0", False, False)
-    Public Subject As New ISString(SF.Subject(L), Me, "", False, False, True, True)
-    Public MainText As New ISString(SF.MainText(L), Me, "", False, False, True, True)
-    Public GroupName As New ISString(SF.GroupName(L), Me, "", False, False, True, True)
+    Public NewsNumber As New ISNumber(SF.LW.NewsNumber(SF.LW.L), Me, NumberType.LongNumber, False, "0", False, True, True, False)
+    Public Date_ As New ISDateTime(SF.LW.Date_(SF.LW.L), Me, True, "0", False, False)
+    Public Subject As New ISString(SF.LW.Subject(SF.LW.L), Me, "", False, False, True, True)
+    Public MainText As New ISString(SF.LW.MainText(SF.LW.L), Me, "", False, False, True, True)
+    Public GroupName As New ISString(SF.LW.GroupName(SF.LW.L), Me, "", False, False, True, True)
     Public ForeignGroup As New Group_(Nothing)
     Sub New(Optional ByVal ISys As QuabeTec.ISystem = Nothing)
-        MyBase.new(SF.News(L), ISys)
+        MyBase.new(SF.LW.News(SF.LW.L), ISys)
         ' News links to Group_ through GroupName rather than through a user id.
         CTC(Me).AddForeignTable(ForeignGroup, {GroupName}, True, False)
         CTC(Me).GiveFieldNameAndAlias()

@@ -86,6 +86,10 @@ Public Class ISEnumMarginRequiredType
         UserLeverage = 1
         ProductMarginRequired = 2
     End Enum
+
+    Public Sub New(ByVal myCaptionname As String, ByVal aISTable As ISTable)
+        MyBase.New(myCaptionname, aISTable, MarginRequiredType.UserMarginRequired.ToString, GetType(MarginRequiredType), New String()() {SF.LW.UserMarginRequired, SF.LW.UserLeverage, SF.LW.ProductMarginRequired})
+    End Sub
     ''' <summary>
     ''' Shadows the base property so callers get the typed enum; the base stores only the integer,
     ''' e.g. UserLeverage is kept as 1. CType does not check range, so a stored 5 comes back as an

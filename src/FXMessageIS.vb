@@ -16,7 +16,7 @@ Inherits MessageWriter
         MyISystem = myis
     End Sub
 
-    Public Sub Write(ByVal e As ISExpression)
+    Public Overloads Sub Write(ByVal e As ISExpression)
         Me.Write(Me.GetExpressionID(e))
         If e.GetType Is GetType(ISExpression) Then
             Me.Write(e.getCFV)
@@ -94,7 +94,7 @@ Inherits MessageWriter
 
     End Sub
 
-    Public Sub Write(ByVal S As ISSelectArray)
+    Public Overloads Sub Write(ByVal S As ISSelectArray)
         Me.Write(S.Size)
         For i = 1 To S.Size
             Me.Write(S.elements(i).SelectPart)
@@ -104,14 +104,14 @@ Inherits MessageWriter
         Next
     End Sub
 
-    Public Sub Write(ByVal e As ISExpressionArray)
+    Public Overloads Sub Write(ByVal e As ISExpressionArray)
         Me.Write(e.Size)
         For i = 1 To e.Size
             Me.Write(e.elements(i))
         Next
     End Sub
 
-    Public Sub Write(ByVal f As ISField)
+    Public Overloads Sub Write(ByVal f As ISField)
         Me.Write(CTC(f.FindTopMostParent).Name)
         Me.Write(f.Alias)
     End Sub

@@ -28,7 +28,7 @@ Public Class FXProcessLoginAndRC
                    ByVal UserName As String, ByVal Password As String, ByVal Role As LoginRole, _
                    ByVal CurrentForm As Control, ByVal MyISystem As ISystem, ByVal product() As String, Optional ByVal EncryptOrNot As Boolean = True, Optional ByVal IsKeepConnect As Boolean = True, Optional ByVal oldRequest As Boolean = True)
         MyBase.New(IPAddressString, port, FirstTry, TryAllIP, GetIPWebServer, CurrentForm, MyISystem)
-        RC = New DBconnection(CObj(Me), oldRequest)
+        RC = New DBconnection(Me, oldRequest)
         Me.MyISystem = MyISystem
         priUserName = UserName
         priPassword = Password

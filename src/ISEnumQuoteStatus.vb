@@ -23,6 +23,10 @@ Public Class ISEnumQuoteStatus
         ProductPositionLockNotAllow
     End Enum
 
+    Public Sub New(ByVal myCaptionname As String, ByVal aISTable As QuabeTec.ISTable)
+        MyBase.New(myCaptionname, aISTable, QuoteStatus.TimeOut.ToString, GetType(QuoteStatus), New String()() {SF.LW.TimeOut, SF.LW.ClientQuote, SF.LW.DealerQuote, SF.LW.ClientCancel, SF.LW.Confirm, SF.LW.NotEnoughMargin, SF.LW.AccountLock, SF.LW.WrongPrice, SF.LW.PriceInconsistent, SF.LW.ProductNotAvaliable, SF.LW.LotsIncorrectWithMultiplier, SF.LW.LotsIncorrectWithMinLots, SF.LW.LotsIncorrectWithMaxLots, SF.LW.UserNotFound, SF.LW.OtherRequestIsWaiting, SF.LW.TransactionTypeWrong, SF.LW.GroupPositionLockNotAllow, SF.LW.ProductPositionLockNotAllow})
+    End Sub
+
     Public Property EnumValue() As QuoteStatus
         Get
             ' Members count up from TimeOut = 0, so a stored integer maps back correctly only

@@ -96,6 +96,10 @@ Partial Public Class ISEnumAutoNewPliq
         Pliq = 2
     End Enum
 
+    Public Sub New(ByVal myCaptionname As String, ByVal aISTable As ISTable)
+        MyBase.New(myCaptionname, aISTable, AutoNewPliqtSatus.Auto.ToString, GetType(AutoNewPliqtSatus), New String()() {SF.LW.Auto, SF.LW.[New], SF.LW.Pliq})
+    End Sub
+
     ''' <summary>
     ''' Returns the index of the first PriStrings entry equal to the row's value, e.g. a match at
     ''' index 1 gives [New]. With no match the function falls through and returns 0, which is Auto.

@@ -81,6 +81,10 @@ Partial Public Class TransactionLog
             ProductPositionLockNotAllow
 		End Enum
 
+		Public Sub New(ByVal myCaptionname As String, ByVal aISTable As ISTable)
+		    MyBase.New(myCaptionname, aISTable, TransactionLogStatus.Confirm.ToString, GetType(TransactionLogStatus), New String()() {SF.LW.Confirm, SF.LW.ConfirmBy, SF.LW.DealBy, SF.LW.LimitOrder, SF.LW.LimitOrderBy, SF.LW.MarginCut, SF.LW.MarginCutBy, SF.LW.RejectBy, SF.LW.ConfirmTimeOut, SF.LW.OverSafeFromLastDeal, SF.LW.VeryDifferentFromCurrentPrice, SF.LW.NotEnoughMargin, SF.LW.DealStop, SF.LW.TradingLimitExcess, SF.LW.Unknown, SF.LW.NotEnoughMarginInLimitOrder, SF.LW.TradingLimitExcessInLimitOrder, SF.LW.AccountLock, SF.LW.NotEnoughLotsForPliq, SF.LW.PriceInconsistent, SF.LW.ProductNotAvaliable, SF.LW.LotsIncorrectWithMultiplier, SF.LW.LotsIncorrectWithMinLots, SF.LW.LotsIncorrectWithMaxLots, SF.LW.UserNotFound, SF.LW.OtherRequestIsWaiting, SF.LW.TransactionTypeWrong, SF.LW.GroupPositionLockNotAllow, SF.LW.ProductPositionLockNotAllow})
+		End Sub
+
 		''' <summary>
 		''' Returns the member name itself, e.g. "RejectBy", not text looked up through SF.LW.
 		''' </summary>

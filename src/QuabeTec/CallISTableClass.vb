@@ -92,7 +92,7 @@ Namespace QuabeTec
 
         Sub SetAliasAndFieldConcat(ByVal [Alias] As String)
             CheckUsing()
-            t.SetCaptionAndFieldConcat([Alias])
+            t.SetAliasAndFieldConcat([Alias])
         End Sub
 
         Sub SetCaptionAndFieldConcat(ByVal Caption As String)

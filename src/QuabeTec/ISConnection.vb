@@ -749,7 +749,15 @@ line1:
         Execute(Sentence, True)
     End Sub
     Public Function PrimaryKeyExistWithoutAutoIncrement(ByVal f As ISTable) As Boolean
-
+        Dim c2 As New ISConcatAnd
+        For i As Integer = 1 To f.PrimaryFields.Size
+            If TypeOf f.PrimaryFields.elements(i) Is ISNumber AndAlso CType(f.PrimaryFields.elements(i), ISNumber).AutoIncrement Then Continue For
+            c2.Add(New ISOperator(f.PrimaryFields.elements(i), f.PrimaryFields.elements(i).InputString, OperatorType.Equal, False))
+        Next
+        If c2.Size = 0 Then
+            Return False
+        End If
+        Return Query(f, c2).Rows.Count > 0
     End Function
 
     Public Function PrimaryKeyExist(ByVal f As ISTable) As Boolean

@@ -105,7 +105,7 @@ Public Class ISError
         Return True
     End Function
     '@begin_replace_sentence
-    Public Overridable Sub Clone(ByVal Err As ISError)
+    Public Overridable Sub Clone(ByRef Err As ISError)
         Err = New ISError()
         Err.n = n
         ReDim Err.myErrorCode(n)

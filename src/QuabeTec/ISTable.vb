@@ -892,6 +892,9 @@ Public Class ISTable
 
     Protected Overridable Sub SampleRecord(ByVal c As ISConnection)
     End Sub
+    Friend Sub RunSampleRecord(ByVal c As ISConnection)
+        SampleRecord(c)
+    End Sub
     ''' <summary>
     ''' On success records the stored key in SearchPrimary and sets AbleToGet, which a primary-key
     ''' update requires. A missing key returns GetFromDatabasetoInputStringPrimaryKeyNotExist and

@@ -36,6 +36,7 @@ Public Class ISystem
 
         If SampleRecord = True Then
             For i = 1 To TrueA.Size
+                TrueA.elements(i).RunSampleRecord(c)
             Next
         End If
 

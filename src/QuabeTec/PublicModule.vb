@@ -264,7 +264,7 @@ Namespace QuabeTec
                 JoinPart = a.Name
             End If
             For i = 1 To a.ForeignTable.Size
-                If a.ForeignTable(i).IsTraverse() = True Then
+                If a.ForeignTable(i).IsTraverse = True Then
                     tempString = ""
                     ' Pairs the parent's key fields with the child's by position, so both lists
                     ' must be the same length.
