@@ -220,7 +220,7 @@ Public Class OfflineTests
         Assert.Equal(3, v.ViewFields.Size)
         Dim sql = ViewGenerate(v, my.DBVersion, Nothing, New ISOperator(New ISExpression(v.FunctionName), "F", OperatorType.Equal, False))
         Assert.StartsWith("select FunctionName as FunctionName,UserAuthorAccessName as UserAuthorAccessName,Caption as Caption from (select UserAuthor.FunctionName", sql)
-        Assert.Contains(" union select UserAuthor.FunctionName as 'FunctionName'", sql)
+        Assert.Contains(" union select RoleAuthor.FunctionName as 'FunctionName'", sql)
         Assert.EndsWith(") as eee where (eee.FunctionName = 'F')", sql)
     End Sub
 
