@@ -1,0 +1,75 @@
+' Part of the plain stand-in for the FX server (stubs/FXServer): its database access, the
+' library's own ISConnection over MariaDB (MySqlConnector), in the MySqlV4_1 dialect.
+Public Class MariaConnection
+    Inherits ISConnection
+    Private ReadOnly Conn As MySqlConnection
+    Private Tx As MySqlTransaction
+    Private Depth As Integer
+
+    Public Sub New(ByVal connectionString As String)
+        DBVersion = New DatabaseVersion(DatabaseType.MySqlV4_1)
+        ' LastInsertID asks @@identity only for ODBC connections; MariaDB answers it as well.
+        CT = ConnectionType.ODBC
+        Conn = New MySqlConnection(connectionString)
+        Conn.Open()
+    End Sub
+
+    Private Function Command(ByVal sql As String) As MySqlCommand
+        Dim c As MySqlCommand = Conn.CreateCommand()
+        c.CommandText = sql
+        c.Transaction = Tx
+        Return c
+    End Function
+
+    ''' <summary>Fills t's columns by position; a table with no columns takes the result's own.</summary>
+    Public Overrides Function Query(ByVal l As String, ByVal t As DataTable) As DataTable
+        LatestSql = l
+        Using r As MySqlDataReader = Command(l).ExecuteReader()
+            If t.Columns.Count = 0 Then
+                For i As Integer = 0 To r.FieldCount - 1
+                    t.Columns.Add(r.GetName(i), r.GetFieldType(i))
+                Next
+            End If
+            While r.Read()
+                Dim row As DataRow = t.NewRow()
+                For i As Integer = 0 To Math.Min(r.FieldCount, t.Columns.Count) - 1
+                    row(i) = If(r.IsDBNull(i), DBNull.Value, Convert.ChangeType(r.GetValue(i), t.Columns(i).DataType, CultureInfo.InvariantCulture))
+                Next
+                t.Rows.Add(row)
+            End While
+        End Using
+        Return t
+    End Function
+
+    Public Overrides Sub Execute(ByVal c As String, Optional ByVal MustThrowException As Boolean = False, Optional ByVal writelog As Boolean = True)
+        LatestExecuteSql = c
+        Command(c).ExecuteNonQuery()
+    End Sub
+
+    ''' <summary>A transaction begun inside another one joins it.</summary>
+    Public Overrides Sub BeginTransaction()
+        If Depth = 0 Then Tx = Conn.BeginTransaction()
+        Depth += 1
+    End Sub
+
+    Public Overrides Sub CommitTransaction()
+        If Depth = 0 Then Return
+        Depth -= 1
+        If Depth = 0 Then
+            Tx.Commit()
+            Tx = Nothing
+        End If
+    End Sub
+
+    ''' <summary>Rolls back the whole transaction, however deep.</summary>
+    Public Overrides Sub RollBackTransaction()
+        If Depth = 0 Then Return
+        Depth = 0
+        Tx.Rollback()
+        Tx = Nothing
+    End Sub
+
+    Public Sub Close()
+        Conn.Close()
+    End Sub
+End Class
