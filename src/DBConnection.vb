@@ -147,13 +147,15 @@ Public Class DBconnection
             Throw New ConnectionDisconnectedException
         End If
         OperationDone.WaitOne()
-        ' An Err with no entries means the delete succeeded.
-        If Err.Size = 0 Then
+        ' An Err with no entries means the delete succeeded. The commit or rollback replaces Err,
+        ' so the delete's own result is kept apart.
+        Dim Result As ISError = Err
+        If Result.Size = 0 Then
             CommitTransaction()
         Else
             RollBackTransaction()
         End If
-        Return Err
+        Return Result
     End Function
     Public Overrides Function DeleteRecordWithoutTransaction(ByVal t As ISTable) As ISError
         Dim RQ As New QuabeTecOperation

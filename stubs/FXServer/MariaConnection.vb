@@ -12,6 +12,9 @@ Public Class MariaConnection
         CT = ConnectionType.ODBC
         Conn = New MySqlConnection(connectionString)
         Conn.Open()
+        ' The client builds raw SQL (views, unions) in its own Access dialect, which quotes aliases
+        ' with []: MariaDB reads those in MSSQL mode.
+        Command("set session sql_mode = concat(@@sql_mode, ',MSSQL')").ExecuteNonQuery()
     End Sub
 
     Private Function Command(ByVal sql As String) As MySqlCommand
