@@ -48,4 +48,8 @@ Public Class FXChartProcess
         Return S.Send(m)
     End Function
 
+    Public Function Send(ByVal m As FXMessageG.RequestHistoricalPrice) As Boolean
+        Return S.Send(m)
+    End Function
+
 End Class

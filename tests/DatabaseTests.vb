@@ -72,9 +72,9 @@ Public Class DatabaseTests
         Dim e = RC.InsertRecord(dep)
         Assert.Equal(1, e.Size)
         Assert.Equal(ErrorType.NumberShouldNumberFormat, e.ErrorCode(1))
-        dep.Amount.InputString = "12"
+        dep.Amount.InputString = "12.25"
         Assert.Equal(0, RC.InsertRecord(dep).Size)
-        Assert.Equal(12D, RC.Query(dep, Where(dep.User_id, "C1")).Rows(0)(dep.Amount.Alias))
+        Assert.Equal(12.25D, CDec(RC.Query(dep, Where(dep.User_id, "C1")).Rows(0)(dep.Amount.Alias)))
     End Sub
 
     <Fact>

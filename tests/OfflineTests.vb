@@ -163,7 +163,7 @@ Public Class OfflineTests
         Assert.Equal("delete DealerUser.* from DealerUser where ( (DealerUser.User_id = 'x') )", my.Sql.Last)
         my.CreateTable(SF.FXSO.Deposit)
         acc.CreateTable(SF.FXSO.Deposit)
-        Assert.Equal("create table Deposit(DepositNumber int auto_increment,User_id varchar(50) ,Amount decimal,Description varchar(50) ,IsCancel bool,SystemDate datetime,constraint Deposit_Pk Primary Key (DepositNumber))", my.Sql.Last)
+        Assert.Equal("create table Deposit(DepositNumber int auto_increment,User_id varchar(50) ,Amount decimal(19,4),Description varchar(50) ,IsCancel bool,SystemDate datetime,constraint Deposit_Pk Primary Key (DepositNumber))", my.Sql.Last)
         Assert.Equal("create table Deposit(DepositNumber autoincrement,User_id text,Amount currency,Description text,IsCancel yesno,SystemDate datetime,constraint Deposit_Pk Primary Key (DepositNumber))", acc.Sql.Last)
     End Sub
 

@@ -258,7 +258,7 @@ Public Class ISConnection
         End If
         If TypeOf (f) Is ISBoolean Then
             If DBVersion.GetDatabasetype = DatabaseName.MySql Then
-                If o = 1 Then
+                If CBool(o) Then
                     Return ("true")
                 Else
                     Return ("false")
@@ -670,13 +670,13 @@ line1:
 
                         f = t.Fields.elements(i)
                         If f.PriType = NumberType.DecimalNumber Then
-                            SubSentence1 = SubSentence1 & t.Fields.elements(i).Name & " decimal" & nostr & ","
+                            SubSentence1 = SubSentence1 & t.Fields.elements(i).Name & " decimal(19,4)" & nostr & ","
                         End If
                         If f.PriType = NumberType.IntegerNumber Then
                             SubSentence1 = SubSentence1 & t.Fields.elements(i).Name & " int" & nostr & ","
                         End If
                         If f.PriType = NumberType.LongNumber Then
-                            SubSentence1 = SubSentence1 & t.Fields.elements(i).Name & " long" & nostr & ","
+                            SubSentence1 = SubSentence1 & t.Fields.elements(i).Name & " bigint" & nostr & ","
                         End If
                     Else
                         f = t.Fields.elements(i)

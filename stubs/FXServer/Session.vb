@@ -225,4 +225,215 @@ Public Class Session
         Sys.SystemSetting.SetValue(m.Name, m.value, Db)
     End Sub
 #End Region
+
+#Region "Dealing, limit orders and account"
+    Private Function Text(ByVal d As Decimal) As String
+        Return d.ToString(CultureInfo.InvariantCulture)
+    End Function
+
+    Private Function DealAllowed(ByVal product As String) As Boolean
+        Dim p = Sys.Product
+        Dim dt As DataTable = Db.Query(p, Where(p.ProductName, product))
+        Return dt.Rows.Count = 1 AndAlso CBool(dt.Rows(0)(p.AllowDeal.Alias)) AndAlso CBool(dt.Rows(0)(p.BackOfficeAllowDeal.Alias))
+    End Function
+
+    Public Sub Handle(ByVal m As StartQuote)
+        If DealAllowed(m.Currency) Then
+            Send(New QuoteAllow)
+        Else
+            Send(New QuoteStop)
+        End If
+    End Sub
+
+    ''' <summary>Records the deal as asked, with no dealing rules: a Transaction row.</summary>
+    Public Sub Handle(ByVal m As TransactionWantConfirm)
+        Dim r As New TransactionDealByDealerClient
+        r.Product = m.Currency
+        r.Price = m.Price
+        r.BuyOrSell = m.BuyOrSell
+        r.Lots = m.Amount
+        Dim userId As String = If(String.IsNullOrEmpty(m.User_id), User, m.User_id)
+        If Not Exists(Sys.clientUser.User_id, userId) Then
+            r.Result = TransactionReturn.UserNotFound
+        ElseIf Not DealAllowed(m.Currency) Then
+            r.Result = TransactionReturn.ProductNotAvaliable
+        Else
+            Dim t = Sys.Transaction
+            CTC(t).Reset()
+            t.TransactionNumber.InputString = NextNumber(t.TransactionNumber)
+            t.User_id.InputString = userId
+            t.Product.InputString = m.Currency
+            t.Lots.InputString = Text(m.Amount)
+            t.NonSettledLots.InputString = Text(m.Amount)
+            t.Price.InputString = Text(m.Price)
+            t.MarketPrice.InputString = Text(m.SourcePrice)
+            t.TransactionType.InputString = m.TransactionType.ToString()
+            t.TransactionDate.InputString = Now.ToString("yyyy-MM-dd HH:mm:ss")
+            t.SystemDate.InputString = Today.ToString("yyyy-MM-dd")
+            t.BuyorSell.InputString = m.BuyOrSell.ToString()
+            t.IsCancel.InputString = "false"
+            t.StopLossLimitNumber.InputString = Nothing
+            t.StopProfitLimitNumber.InputString = Nothing
+            ' Checked above; InsertRecord's foreign key check cannot query a null number key.
+            Db.InsertUnsafe(t)
+            r.Result = TransactionReturn.Success
+            r.TransactionNumber = CLng(t.TransactionNumber.InputString)
+        End If
+        Send(r)
+    End Sub
+
+    ''' <summary>Stores the order under a new number; a stop-limit is tied to its transaction.</summary>
+    Private Function PlaceLimitOrder(ByVal input As String(), ByVal pliq As String) As LimitOrderReturn
+        Dim t = Sys.LimitOrder
+        SF.ChangeArrayToInputString(t, input)
+        Dim lots As Decimal
+        If Not Exists(Sys.clientUser.User_id, t.User_id.InputString) Then Return LimitOrderReturn.UserNotExist
+        If Not Exists(Sys.Product.ProductName, t.Product.InputString) Then Return LimitOrderReturn.ProductNotExist
+        If Not Decimal.TryParse(t.Lots.InputString, NumberStyles.Float, CultureInfo.InvariantCulture, lots) OrElse lots <= 0 Then Return LimitOrderReturn.LotsNumberNotValid
+        If pliq IsNot Nothing Then
+            If Not Exists(Sys.Transaction.TransactionNumber, pliq) Then Return LimitOrderReturn.PliqTransactionNumberNotFound
+            t.PliqTransactionNumber.InputString = pliq
+        End If
+        t.LimitOrderNumber.InputString = NextNumber(t.LimitOrderNumber)
+        Return If(Db.InsertRecord(t).Size = 0, LimitOrderReturn.Success, LimitOrderReturn.Unknown)
+    End Function
+
+    Public Sub Handle(ByVal m As NewLimitOrder)
+        Dim r As New NewLimitOrderResult
+        r.Result = PlaceLimitOrder(m.InputString, Nothing)
+        Send(r)
+    End Sub
+
+    Public Sub Handle(ByVal m As NewStopLimit)
+        Dim r As New NewLimitOrderResult
+        r.Result = PlaceLimitOrder(m.InputString, m.TransactionNumber.ToString())
+        Send(r)
+    End Sub
+
+    Public Sub Handle(ByVal m As EditLimitOrder)
+        Dim t = Sys.LimitOrder
+        Dim r As New EditLimitOrderResultNew
+        SF.ChangeArrayToInputString(t, m.InputString)
+        If Not Db.PrimaryKeyExist(t) Then
+            r.Result = LimitOrderReturn.LimitOrderNumberNotFound
+        Else
+            r.Result = If(Db.UpdateRecordWithoutTransaction(t).Size = 0, LimitOrderReturn.Success, LimitOrderReturn.Unknown)
+        End If
+        Send(r)
+    End Sub
+
+    Private Function CancelLimitOrder(ByVal number As Long) As LimitOrderReturn
+        Dim t = Sys.LimitOrder
+        t.LimitOrderNumber.InputString = number.ToString()
+        If Not Db.PrimaryKeyExist(t) Then Return LimitOrderReturn.LimitOrderNumberNotFound
+        Return If(Db.DeleteRecord(t).Size = 0, LimitOrderReturn.Success, LimitOrderReturn.Unknown)
+    End Function
+
+    Public Sub Handle(ByVal m As CancelLimit)
+        Dim r As New CancelLimitResultNew
+        r.Result = CancelLimitOrder(m.LimitOrder)
+        Send(r)
+    End Sub
+
+    ''' <summary>SuccessDeletedReached: 0 when the order was deleted, 1 when it was already gone.</summary>
+    Public Sub Handle(ByVal m As CancelLimitR)
+        Dim r As New CancelLimitResult
+        r.SuccessDeletedReached = If(CancelLimitOrder(m.LimitOrder) = LimitOrderReturn.Success, 0, 1)
+        Send(r)
+    End Sub
+
+    ''' <summary>Loads the logged-in user's row, lets change set fields, and writes it back.</summary>
+    Private Sub UpdateUser(ByVal change As Action)
+        UserField.InputString = User
+        If Db.GetFromDatabaseToInputString(UserTable).Size > 0 Then Return
+        change()
+        Db.UpdateRecordWithoutTransaction(UserTable).ListError()
+    End Sub
+
+    Public Sub Handle(ByVal m As ChangePassowrd)
+        UpdateUser(Sub() PasswordField.InputString = m.password)
+        Send(New ChangePasswordResult)
+    End Sub
+
+    Public Sub Handle(ByVal m As ClientSetting)
+        Dim c = Sys.clientUser
+        If UserTable IsNot c Then Return
+        UpdateUser(Sub()
+                       c.SettingDealLots.InputString = Text(m.SettingDealLots)
+                       c.SettingDealType.InputString = m.SettingDealType.ToString()
+                       c.SettingLimitLots.InputString = Text(m.SettingLimitLots)
+                       c.SettingLimitType.InputString = m.SettingLimitType.ToString()
+                       c.SettingLimitBuyOrSell.InputString = m.SettingLimitBuyOrSell.ToString()
+                   End Sub)
+    End Sub
+#End Region
+
+#Region "Charts"
+    ''' <summary>The stored bars of that product and period before LatestTime, newest first.</summary>
+    Public Sub Handle(ByVal m As RequestHistoricalPrice)
+        Dim p = Prices.PriceRecord
+        Dim w As New ISConcatAnd
+        w.Add(Where(p.Symbol, m.Product))
+        w.Add(Where(p.Period, m.Period))
+        w.Add(New ISOperator(p.PriceDate, m.LatestTime.ToString("yyyy-MM-dd HH:mm:ss"), OperatorType.Smaller, False))
+        Dim dt As DataTable = Db.Query(p, w)
+        dt.DefaultView.Sort = p.PriceDate.Alias & " desc"
+        Dim r As New RequestHistoricalResult
+        r.Data = dt.DefaultView.ToTable()
+        Send(r)
+    End Sub
+
+    Public Sub Handle(ByVal m As RemoveAllPrice)
+        Send(New RemoveAllPriceSuccess)
+    End Sub
+#End Region
+
+#Region "Demo registration"
+    ''' <summary>Stands in for the code a web or SMS service would deliver: it comes back in Result.</summary>
+    Public Sub Handle(ByVal m As DemoUserRequestVerificationCodeAndResult)
+        VerificationCode = Random.Shared.Next(100000, 1000000).ToString()
+        m.Result = Encoding.ASCII.GetBytes(VerificationCode)
+        Send(m)
+    End Sub
+
+    ''' <summary>A new ClientUser from the DemoUserTemplate, numbered by DemoUserPrefix and
+    ''' DemoUserAccnumber; its user id and password come back in ServerDefault.</summary>
+    Public Sub Handle(ByVal m As DemoUserRegisterAndResult)
+        Dim c = Sys.clientUser
+        Dim e As New ISError
+        Dim input As String() = If(m.InputString, New String() {})
+        Dim required As String() = {c.Phone.Caption, c.Email.Caption, "First Name", "Last Name"}
+        For i As Integer = 0 To required.Length - 1
+            If i >= input.Length OrElse String.IsNullOrWhiteSpace(input(i)) Then e.Add(required(i), ErrorType.StringNeedToInput)
+        Next
+        m.VerificationCodeSuccess = e.Size = 0 AndAlso m.VerificationCode IsNot Nothing AndAlso m.VerificationCode = VerificationCode
+        If m.VerificationCodeSuccess Then
+            Dim s = Sys.SystemSetting
+            Dim tpl = Sys.ClientUserTemplate
+            tpl.TemplateName.InputString = s.DemoUserTemplate(Db)
+            e = Db.GetFromDatabaseToInputString(tpl)
+            If e.Size = 0 Then
+                CTC(c).Reset()
+                For Each f In Enumerable.Range(1, CTC(tpl).Fields.Size).Select(Function(i) CTC(tpl).Fields.elements(i))
+                    For i As Integer = 1 To CTC(c).Fields.Size
+                        If CTC(c).Fields.elements(i).Name = f.Name Then CTC(c).Fields.elements(i).InputString = f.InputString
+                    Next
+                Next
+                Dim number As String = s.DemoUserAccnumber(Db)
+                c.User_id.InputString = s.DemoUserPrefix(Db) & number
+                c.Password.InputString = Random.Shared.Next(100000, 1000000).ToString()
+                c.Phone.InputString = input(0)
+                c.Email.InputString = input(1)
+                c.ClientName.InputString = input(2) & " " & input(3)
+                e = Db.InsertRecord(c)
+                If e.Size = 0 Then
+                    s.DemoUserAccnumber(Db) = (CLng(number) + 1).ToString()
+                    m.ServerDefault = {c.User_id.InputString, c.Password.InputString}
+                End If
+            End If
+        End If
+        SF.ISErrorToArray(e, m.Msg, m.Code)
+        Send(m)
+    End Sub
+#End Region
 End Class
