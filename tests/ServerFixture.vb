@@ -18,42 +18,13 @@ Public Class ServerFixture
         ConnectionString = cs & ";Database=fxtest_" & Guid.NewGuid().ToString("N").Substring(0, 12)
         Start()
         Staff = Login(FXProcessLoginAndRC.LoginRole.Staff, "Staff1", "Staff1p")
-        Dim a = SF.FXSO.Agent
-        CTC(a).Reset()
-        a.User_id.InputString = "Agent1"
-        a.Password.InputString = "Agent1p"
-        Check(Staff.RC.InsertRecord(a))
         AddClient("C1")
-        Dim g = SF.FXSO.ProductGroup
-        g.ProductGroupName.InputString = "Forex"
-        g.Color.InputString = "Red"
-        Check(Staff.RC.InsertRecord(g))
-        AddProduct("EURUSD", True)
-        AddProduct("USDJPY", False)
-        Dim t = SF.FXSO.ClientUserTemplate
-        CTC(t).Reset()
-        t.TemplateName.InputString = "DemoUser"
-        t.GroupName.InputString = "5"
-        t.InterestGroupName.InputString = "Normal"
-        t.Agent.InputString = "Agent1"
-        t.IsSupend.InputString = "false"
-        Check(Staff.RC.InsertRecord(t))
-    End Sub
-
-    Private Sub AddProduct(ByVal name As String, ByVal allowDeal As Boolean)
+        ' A product that does not allow dealing.
         Dim p = SF.FXSO.Product
-        CTC(p).Reset()
-        For Each f In {p.ProductName, p.NameFromPriceServer, p.NickNameToClient, p.NickNameToDealer, p.NickNameToClientWithLanguage, p.ProductDescription}
-            f.InputString = name
-        Next
-        p.ProductGroup.InputString = "Forex"
-        For Each f In {p.Isdirect, p.IsUpdateDayHighLow, p.DefaultProduct}
-            f.InputString = "true"
-        Next
-        p.AllowDeal.InputString = allowDeal.ToString()
-        p.Digit.InputString = "4"
-        p.ContractSize.InputString = "100000"
-        Check(Staff.RC.InsertRecord(p))
+        p.ProductName.InputString = "USDJPY"
+        Check(Staff.RC.GetFromDatabaseToInputString(p))
+        p.AllowDeal.InputString = "false"
+        Check(Staff.RC.UpdateRecordWithoutTransaction(p))
     End Sub
 
     ''' <summary>A staff connection, for setting up rows through the library.</summary>
