@@ -38,6 +38,8 @@ Public Class DealingTests
         Assert.Equal(LimitOrderReturn.ProductNotExist, placed.Take().Result)
         client.Send(New NewLimitOrder With {.InputString = Order("EURUSD", "0")})
         Assert.Equal(LimitOrderReturn.LotsNumberNotValid, placed.Take().Result)
+        client.Send(New NewStopLimit With {.InputString = Order("EURUSD", "1"), .TransactionNumber = 999})
+        Assert.Equal(LimitOrderReturn.PliqTransactionNumberNotFound, placed.Take().Result)
         client.Send(New NewLimitOrder With {.InputString = Order("EURUSD", "2")})
         Assert.Equal(LimitOrderReturn.Success, placed.Take().Result)
         Dim row = client.RC.Query(lo, mine).Rows(0)
@@ -54,6 +56,10 @@ Public Class DealingTests
         Assert.Equal(0, client.RC.Query(lo, mine).Rows.Count)
         client.Send(New CancelLimit With {.LimitOrder = number})
         Assert.Equal(LimitOrderReturn.LimitOrderNumberNotFound, cancelled.Take().Result)
+        Dim gone As New Replies(Of CancelLimitResult)
+        AddHandler client.CancelLimitResult, AddressOf gone.Add
+        client.Send(New CancelLimitR With {.LimitOrder = number})
+        Assert.Equal(1, gone.Take().SuccessDeletedReached)
         client.CloseConnection()
     End Sub
 

@@ -167,6 +167,26 @@ Public Class OfflineTests
         Assert.Equal("create table Deposit(DepositNumber autoincrement,User_id text,Amount currency,Description text,IsCancel yesno,SystemDate datetime,constraint Deposit_Pk Primary Key (DepositNumber))", acc.Sql.Last)
     End Sub
 
+    Private Class Pair
+        Inherits ISTable
+        Public A As New ISString("A", Me, "", False, True, True, True)
+        Public Sub New()
+            MyBase.New("Pair", "Pair", Nothing)
+            CTC(Me).GiveFieldNameAndAlias()
+            CTC(Me).SetAliasAndFieldConcat("P")
+            CTC(Me).ActivateTables()
+            CTC(Me).ActivateFields()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub QuabeTec_alias_concat_prefixes_the_fields()
+        Dim t As New Pair
+        Assert.Equal("P", CTC(t).Alias)
+        Assert.Equal("PA", t.A.Alias)
+        Assert.Equal("A", t.A.Caption)
+    End Sub
+
     <Fact>
     Public Sub QuabeTec_validation_errors_in_the_chosen_language()
         Dim d As New Deposit
