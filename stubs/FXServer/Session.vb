@@ -62,12 +62,6 @@ Public Class Session
         Return If(v Is DBNull.Value, 1, CLng(v) + 1).ToString()
     End Function
 
-    Private Function ErrorOf(ByVal ex As Exception) As ISError
-        Dim e As New ISError
-        e.Add(ex.Message, ErrorType.Unknown)
-        Return e
-    End Function
-
 #Region "Version and login"
     Public Sub Handle(ByVal m As SystemMessageGroup.Version)
         If m.Signature = Conn.Group.Signature() Then
@@ -120,34 +114,41 @@ Public Class Session
 #End Region
 
 #Region "Database requests"
-    Public Sub Handle(ByVal m As RequestISQuery)
+    ''' <summary>The rows, or the error's text in ErrorString.</summary>
+    Private Sub AnswerQuery(ByVal q As Func(Of DataTable))
         Dim r As New QueryResult
         Try
-            r.DT = Db.Query(m.S, m.W, m.O, m.G, m.IsDistinct)
+            r.DT = q()
         Catch ex As Exception
             r.ErrorString = ex.Message
         End Try
         Send(r)
+    End Sub
+
+    ''' <summary>The ISError as arrays in a ConnectionResult; an exception becomes an Unknown error.</summary>
+    Private Sub Answer(ByVal op As Func(Of ISError))
+        Dim e As ISError
+        Try
+            e = op()
+        Catch ex As Exception
+            e = New ISError
+            e.Add(ex.Message, ErrorType.Unknown)
+        End Try
+        Dim r As New ConnectionResult
+        SF.ISErrorToArray(e, r.Msg, r.Code)
+        Send(r)
+    End Sub
+
+    Public Sub Handle(ByVal m As RequestISQuery)
+        AnswerQuery(Function() Db.Query(m.S, m.W, m.O, m.G, m.IsDistinct))
     End Sub
 
     Public Sub Handle(ByVal m As RequestISQueryJoin)
-        Dim r As New QueryResult
-        Try
-            r.DT = Db.QueryJoin(m.S, m.W)
-        Catch ex As Exception
-            r.ErrorString = ex.Message
-        End Try
-        Send(r)
+        AnswerQuery(Function() Db.QueryJoin(m.S, m.W))
     End Sub
 
     Public Sub Handle(ByVal m As RequestQuery)
-        Dim r As New QueryResult
-        Try
-            r.DT = Db.Query(m.Query, If(m.DT, New DataTable))
-        Catch ex As Exception
-            r.ErrorString = ex.Message
-        End Try
-        Send(r)
+        AnswerQuery(Function() Db.Query(m.Query, If(m.DT, New DataTable)))
     End Sub
 
     Public Sub Handle(ByVal m As ExecuteNonQuery)
@@ -161,49 +162,39 @@ Public Class Session
     End Sub
 
     Public Sub Handle(ByVal m As QuabeTecOperation)
-        Dim e As ISError
-        Try
-            Dim t As ISTable = Sys.FoundBaseTableInstance(m.TableName)
-            SF.ChangeArrayToInputString(t, m.InputString)
-            Select Case m.OperationType
-                Case QuabeTecOperationType.Insert
-                    e = Db.InsertRecord(t)
-                Case QuabeTecOperationType.Update
-                    e = Db.UpdateRecordWithoutTransaction(t)
-                Case QuabeTecOperationType.UpdateIncludePrimary
-                    e = Db.UpdateRecordWithoutTransaction(t, Nothing, True)
-                Case QuabeTecOperationType.Delete
-                    e = Db.DeleteRecord(t)
-                Case Else
-                    e = Db.DeleteRecordWithoutTransaction(t)
-            End Select
-        Catch ex As Exception
-            e = ErrorOf(ex)
-        End Try
-        Dim r As New ConnectionResult
-        SF.ISErrorToArray(e, r.Msg, r.Code)
-        Send(r)
+        Answer(Function()
+                   Dim t As ISTable = Sys.FoundBaseTableInstance(m.TableName)
+                   SF.ChangeArrayToInputString(t, m.InputString)
+                   Select Case m.OperationType
+                       Case QuabeTecOperationType.Insert
+                           Return Db.InsertRecord(t)
+                       Case QuabeTecOperationType.Update
+                           Return Db.UpdateRecordWithoutTransaction(t)
+                       Case QuabeTecOperationType.UpdateIncludePrimary
+                           Return Db.UpdateRecordWithoutTransaction(t, Nothing, True)
+                       Case QuabeTecOperationType.Delete
+                           Return Db.DeleteRecord(t)
+                       Case Else
+                           Return Db.DeleteRecordWithoutTransaction(t)
+                   End Select
+               End Function)
     End Sub
 
     Public Sub Handle(ByVal m As GetFromDatabase)
-        Dim e As ISError
-        Try
-            Dim t As ISTable = Sys.FoundBaseTableInstance(m.TableName)
-            For i As Integer = 1 To CTC(t).PrimaryFields.Size
-                CTC(t).PrimaryFields.elements(i).InputString = m.KeyInputString(i - 1)
-            Next
-            e = Db.GetFromDatabaseToInputString(t)
-        Catch ex As Exception
-            e = ErrorOf(ex)
-        End Try
-        Dim r As New ConnectionResult
-        SF.ISErrorToArray(e, r.Msg, r.Code)
-        Send(r)
+        Answer(Function()
+                   Dim t As ISTable = Sys.FoundBaseTableInstance(m.TableName)
+                   For i As Integer = 1 To CTC(t).PrimaryFields.Size
+                       CTC(t).PrimaryFields.elements(i).InputString = m.KeyInputString(i - 1)
+                   Next
+                   Return Db.GetFromDatabaseToInputString(t)
+               End Function)
     End Sub
 
-    ''' <summary>1 begins, 2 commits, 3 rolls back.</summary>
+    ''' <summary>1 begins, 2 commits, 3 rolls back; a failure comes back as an Unknown error.</summary>
     Public Sub Handle(ByVal m As FXMessageG.TransactionType)
-        Dim e As New ISError
+        Dim r As New TransactionResult
+        r.Msg = {}
+        r.Code = {}
         Try
             Select Case m.TType
                 Case 1
@@ -214,10 +205,9 @@ Public Class Session
                     Db.RollBackTransaction()
             End Select
         Catch ex As Exception
-            e = ErrorOf(ex)
+            r.Msg = {ex.Message}
+            r.Code = {ErrorType.Unknown}
         End Try
-        Dim r As New TransactionResult
-        SF.ISErrorToArray(e, r.Msg, r.Code)
         Send(r)
     End Sub
 
