@@ -11,7 +11,7 @@ Public Class Session
     Private ReadOnly Db As MariaConnection
     Private WithEvents Conn As FXClientConnection
     Private User As String
-    Private UserTable As ISTable, UserField, PasswordField As ISField
+    Private UserField, PasswordField As ISField
     Private VerificationCode As String
 
     Public Sub New(ByVal owner As Server, ByVal tcp As TcpClient)
@@ -103,11 +103,10 @@ Public Class Session
         r.OK = dt.Rows.Count = 1 AndAlso PublicModule.CheckNull(dt.Rows(0)(pw.Alias)) = password
         If r.OK Then
             User = name
-            UserTable = id.ParentTable
             UserField = id
             PasswordField = pw
             r.ProductPosition = Db.Query(Sys.ProductPosition, Where(Sys.ProductPosition.User_id, name))
-            Owner.Login(CTC(UserTable).Name & "/" & name, Me)
+            Owner.Login(CTC(id.ParentTable).Name & "/" & name, Me)
         End If
         Send(r)
     End Sub
@@ -335,9 +334,9 @@ Public Class Session
     ''' <summary>Loads the logged-in user's row, lets change set fields, and writes it back.</summary>
     Private Sub UpdateUser(ByVal change As Action)
         UserField.InputString = User
-        If Db.GetFromDatabaseToInputString(UserTable).Size > 0 Then Return
+        If Db.GetFromDatabaseToInputString(UserField.ParentTable).Size > 0 Then Return
         change()
-        Db.UpdateRecordWithoutTransaction(UserTable).ListError()
+        Db.UpdateRecordWithoutTransaction(UserField.ParentTable).ListError()
     End Sub
 
     Public Sub Handle(ByVal m As ChangePassowrd)
@@ -347,7 +346,7 @@ Public Class Session
 
     Public Sub Handle(ByVal m As ClientSetting)
         Dim c = Sys.clientUser
-        If UserTable IsNot c Then Return
+        If UserField Is Nothing OrElse UserField.ParentTable IsNot c Then Return
         UpdateUser(Sub()
                        c.SettingDealLots.InputString = Text(m.SettingDealLots)
                        c.SettingDealType.InputString = m.SettingDealType.ToString()

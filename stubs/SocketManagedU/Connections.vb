@@ -126,11 +126,11 @@ End Class
 
 Public Class ClientConnection
     Inherits ConnectionManaged
-    Public ReadOnly InterfaceControl As Control
 
+    ''' <summary>The interface control and EncryptOrNot are accepted; ClientProcess dispatches to
+    ''' the control itself and the transport is not encrypted.</summary>
     Public Sub New(ByVal s As Socket, ByVal c As Control, ByVal g As UserMessageGroup, ByVal EncryptOrNot As Boolean)
         MyBase.New(s, g)
-        InterfaceControl = c
     End Sub
 
     ''' <summary>The server's key for an encrypted transport; this replacement does not encrypt.</summary>
@@ -154,7 +154,7 @@ Public Class ClientProcess
     Private ReadOnly Wrapper As InterfaceControlWrapper
     Private ReadOnly Group As UserMessageGroup
     Private ReadOnly EncryptOrNot As Boolean
-    Private Closing, Connecting As Boolean
+    Private Closing As Boolean
     Private Connections As Integer
     Private LastHeard As Date, TimedOut As Boolean
     Private ReadOnly Watch As Timer
