@@ -1454,11 +1454,11 @@ Public Class CurrencyFunction
     Public Function GetClientLotsMultiplier(ByVal ProductIndex As Integer, Optional ByVal username As String = "") As Decimal
         Dim Value1 As Decimal, Value2 As Decimal
         If username = "" Then
-            Value1 = GetGroupLotsMultiplier("", 0)
+            Value1 = GetGroupLotsMultiplier("", ProductIndex)
             Value2 = GetClientDR()(FXSO.clientUser.LotsMultiplier.Alias)
         Else
             Dim DR As DataRow = GetClientDR(username)
-            Value1 = GetGroupLotsMultiplier(DR(FXSO.clientUser.GroupName.Alias), 0)
+            Value1 = GetGroupLotsMultiplier(DR(FXSO.clientUser.GroupName.Alias), ProductIndex)
             Value2 = DR(FXSO.clientUser.LotsMultiplier.Alias)
         End If
         If Value1 > Value2 Then Return Value1
@@ -1486,11 +1486,11 @@ Public Class CurrencyFunction
     Public Function GetClientMaxLots(ByVal ProductIndex As Integer, Optional ByVal username As String = "") As Decimal
         Dim Value1 As Decimal, Value2 As Decimal
         If username = "" Then
-            Value1 = GetGroupMaxLotsPerDeal("", 0)
+            Value1 = GetGroupMaxLotsPerDeal("", ProductIndex)
             Value2 = GetClientDR()(FXSO.clientUser.MaxLotsPerDeal.Alias)
         Else
             Dim DR As DataRow = GetClientDR(username)
-            Value1 = GetGroupMaxLotsPerDeal(DR(FXSO.clientUser.GroupName.Alias), 0)
+            Value1 = GetGroupMaxLotsPerDeal(DR(FXSO.clientUser.GroupName.Alias), ProductIndex)
             Value2 = DR(FXSO.clientUser.MaxLotsPerDeal.Alias)
         End If
         If Value1 > Value2 Then Return Value2

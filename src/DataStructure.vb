@@ -115,7 +115,7 @@ End Class
 Public Class LoginLogoutRecordLog
     Inherits ISTable
 
-    Public ConnectionNumber As New ISNumber(SF.LW.User_id(SF.LW.L), Me, NumberType.IntegerNumber, False, "0", False, False, False, False)
+    Public ConnectionNumber As New ISNumber(SF.LW.ConnectionNumber(SF.LW.L), Me, NumberType.IntegerNumber, False, "0", False, False, False, False)
     Public User_ID As New ISString(SF.LW.User_id(SF.LW.L), Me, "", False, False, True, True)
     Public UserType As New ISString(SF.LW.UserType(SF.LW.L), Me, "", False, False, True, True)
     Public InternetIP As New ISString(SF.LW.InternetIP(SF.LW.L), Me, "", False, False, True, True)

@@ -24,12 +24,8 @@ Public Class ClientUser
     Public OutDeposit As New QuabeTec.ISNumber(SF.LW.OutDeposit(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
     Public NetAdjust As New QuabeTec.ISNumber(SF.LW.NetAdjust(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
     Public PandL As New QuabeTec.ISNumber(SF.LW.PandL(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
-    ''' <summary>
-    ''' DayCommissionValue and NightCommissionValue both take SF.LW.Commission as their first
-    ''' argument, so that text alone does not tell them apart; refer to them by member.
-    ''' </summary>
-    Public DayCommissionValue As New QuabeTec.ISNumber(SF.LW.Commission(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
-    Public NightCommissionValue As New QuabeTec.ISNumber(SF.LW.Commission(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public DayCommissionValue As New QuabeTec.ISNumber(SF.LW.DayCommissionValue(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public NightCommissionValue As New QuabeTec.ISNumber(SF.LW.NightCommissionValue(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
     Public MarginRequired As New QuabeTec.ISNumber(SF.LW.MarginRequired(SF.LW.L), Me, QuabeTec.NumberType.DecimalNumber, True, "0", False, False, False, False)
 
     Public ProductAvaliableGroupName As New QuabeTec.ISString(SF.LW.ProductAvaliableGroupName(SF.LW.L), Me, "", False, False, True, True)

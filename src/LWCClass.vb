@@ -66,7 +66,7 @@ Public Class LWCClass
         PeriodWords(3) = New String() {"30 Minutes", "30 分鐘", "30 分钟"}
         PeriodWords(4) = New String() {"1 Hour", "每小時", "每小时"}
         PeriodWords(5) = New String() {"Daily", "每日", "每日"}
-        PeriodWords(6) = New String() {"Weekyly", "每週", "每周"}
+        PeriodWords(6) = New String() {"Weekly", "每週", "每周"}
         PeriodWords(7) = New String() {"Monthly", "每月", "每月"}
         NewChart = {"New Chart", "開新圖表", "开新图表"}
         System_ = {"System", "系統", "系统"}

@@ -127,7 +127,7 @@ Partial Public Class LWClass
 
     Public ReachStatus() As String = New String() {"ReachStatus", "到價狀態", "到价状态", "สถานะของราคา"}
     Public PlaceDate() As String = New String() {"Place Date", "新增日期", "新增日期", "เพิ่มวันที่"}
-    Public UpdateDate() As String = New String() {"Place Date", "修改日期", "修改日期", "แก้ไขวันที่"}
+    Public UpdateDate() As String = New String() {"Update Date", "修改日期", "修改日期", "แก้ไขวันที่"}
     Public ReachedDate1() As String = New String() {"Reached Date1", "到價日期1", "到价日期1", "Reached Date1"}
     Public ReachedDate2() As String = New String() {"Reached Date2", "到價日期1", "到价日期2", "Reached Date2"}
     Public ReachedDate() As String = New String() {"Reached Date", "到價日期", "到价日期", "วันที่ของราคา"}
@@ -1129,8 +1129,8 @@ Partial Public Class LWClass
     ''' texts here have no placeholder, and String.Format ignores an unused argument. The field name
     ''' therefore shows only in the languages whose text contains {0}.
     ''' </summary>
-    Public ISBooleanShouldTrueOrFalse() As String = New String() {"Please input true or false for the field ", "{0}欄位請輸入是或否！", "{0}栏位请输入是或否！", "กรุณาใส่จริงหรือเท็จสำหรับเขตข้อมูล"}
-    Public ISDateTimeShouldDateFormat() As String = New String() {"Please input a valid date time for the field ", "{0}欄位請輸入日期時間！", "{0}栏位请输入日期时间！", "กรุณาใส่วันเวลาที่ถูกต้องสำหรับเขตข้อมูล"}
+    Public ISBooleanShouldTrueOrFalse() As String = New String() {"Please input true or false for the field {0}", "{0}欄位請輸入是或否！", "{0}栏位请输入是或否！", "กรุณาใส่จริงหรือเท็จสำหรับเขตข้อมูล {0}"}
+    Public ISDateTimeShouldDateFormat() As String = New String() {"Please input a valid date time for the field {0}", "{0}欄位請輸入日期時間！", "{0}栏位请输入日期时间！", "กรุณาใส่วันเวลาที่ถูกต้องสำหรับเขตข้อมูล {0}"}
     ''' <summary>
     ''' {0} appears twice in each text here, and String.Format puts the same table name in both
     ''' places. The English text starts with a space.

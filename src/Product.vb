@@ -281,8 +281,7 @@ Public Class QuoteLog
     Public Agent As ISString = New ISString(SF.LW.Agent(SF.LW.L), Me, "", False, False, True, True)
 
     Public Sub New(Optional ByVal a As ISystem = Nothing)
-        ' The table caption is a fixed literal rather than taken from SF.LW like the other tables.
-        MyBase.New("報價記錄", a)
+        MyBase.New(SF.LW.QuoteLog(SF.LW.L), a)
         CTC(Me).GiveFieldNameAndAlias()
         CTC(Me).ActivateTables()
         CTC(Me).ActivateFields()

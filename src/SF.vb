@@ -17,8 +17,7 @@ Public Module SF
     Public ReconnectSecond As Integer = 15
     Public VIPUserName() As String = {}
     Public Function DataTableToReadonlyView(ByVal dt As Silverlight.DataTable) As Silverlight.DataView
-        Dim dv As New Silverlight.DataView
-        dv.Table = dt
+        Dim dv As New Silverlight.DataView(dt)
         Return dv
     End Function
     Public Class CalculatePerformance
@@ -255,10 +254,10 @@ Public Module SF
         Dim DateFormatter As System.Globalization.DateTimeFormatInfo = Nothing
         If DateFormatter Is Nothing Then
             DateFormatter = New System.Globalization.DateTimeFormatInfo
+            DateFormatter.Calendar = New System.Globalization.GregorianCalendar
             DateFormatter.ShortDatePattern = "yyyy-MM-dd"
             DateFormatter.ShortTimePattern = "HH:mm"
             DateFormatter.LongDatePattern = "HH:mm:ss"
-            DateFormatter.Calendar = New System.Globalization.GregorianCalendar
             Return DateFormatter
         Else
             Return DateFormatter

@@ -39,6 +39,21 @@ Public Class OfflineTests
         Assert.Equal(-900D, cf.GetPandLDirectlyFromLastDeal(Position("EURUSD", False, 1.23D, 2)))
         ' Not direct: a point is worth 100000 / 100 / 125 = 8 a lot.
         Assert.Equal(-800D, cf.GetPandLDirectlyFromLastDeal(Position("USDJPY", True, 126D, 1)))
+        ' The client's own group rows: each product reads its own row.
+        Dim g = SF.FXSO.GroupSetting, c = SF.FXSO.clientUser
+        Dim gs As New DataTable, client As New DataTable
+        gs.Columns.Add(g.Product.Alias, GetType(String))
+        gs.Columns.Add(g.LotsMultiplier.Alias, GetType(Decimal))
+        gs.Columns.Add(g.MaxLotsPerDeal.Alias, GetType(Decimal))
+        gs.Rows.Add("EURUSD", 0.5D, 10D)
+        gs.Rows.Add("USDJPY", 1D, 20D)
+        client.Columns.Add(c.LotsMultiplier.Alias, GetType(Decimal))
+        client.Columns.Add(c.MaxLotsPerDeal.Alias, GetType(Decimal))
+        client.Rows.Add(0.8D, 15D)
+        Dim own As New CurrencyFunction(ProductTable(), New DataTable, {}, {}, gs, {}, {}, client, {}, {})
+        Assert.Equal(1D, own.GetClientLotsMultiplier(1))
+        Assert.Equal(15D, own.GetClientMaxLots(1))
+        Assert.Equal(10D, own.GetClientMaxLots(0))
     End Sub
 
     <Fact>
@@ -84,6 +99,8 @@ Public Class OfflineTests
         perf.MarkLastDifferent("a")
         perf.MarkLastDifferent("b")
         Assert.Equal("b", perf.s(2))
+        Assert.Equal("yyyy-MM-dd", SF.GetDateCalendarFormat().ShortDatePattern)
+        Assert.Equal(1, SF.DataTableToReadonlyView(dt).Count)
     End Sub
 
     <Fact>
@@ -203,6 +220,7 @@ Public Class OfflineTests
         Try
             SF.LW.L = 0
             Dim english = e.ToUserMessage("Amount", ErrorType.NumberShouldNumberFormat)
+            Assert.EndsWith(e.ErrorMessage(3), e.ToUserMessage(e.ErrorMessage(3), e.ErrorCode(3)))
             SF.LW.L = 1
             Assert.NotEqual(english, e.ToUserMessage("Amount", ErrorType.NumberShouldNumberFormat))
             Assert.Contains("Amount", english)
