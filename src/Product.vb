@@ -72,6 +72,7 @@ Public Class Product
                  ByVal bi As Decimal, _
                  ByVal si As Decimal, _
                  ByVal group As String)
+        CTC(Me).Reset()
         Me.ProductName.InputString = ProductName
         Me.NameFromPriceServer.InputString = NameFromPriceServer
         Me.NickNameToClient.InputString = NickNameToClient
@@ -237,9 +238,16 @@ Public Class ProductGroup
         CTC(Me).ActivateFields()
     End Sub
     ''' <summary>
-    ''' No sample group rows are inserted.
+    ''' The two groups that the sample products name.
     ''' </summary>
     Protected Overrides Sub SampleRecord(ByVal c As ISConnection)
+        If BeforeSC.DeliverVersion = False Then
+            CTC(Me).Reset()
+            ProductGroupName.InputString = "Forex"
+            c.InsertRecord(Me).ListError()
+            ProductGroupName.InputString = "Future"
+            c.InsertRecord(Me).ListError()
+        End If
     End Sub
 End Class
 

@@ -474,8 +474,11 @@ Public Class SystemSetting : Inherits VariableTable
         Me.DealLimitPerDeal(c) = 30
         ' Only today's date is kept; the SystemDate setter drops the time part of Now.
         Me.SystemDate(c) = Now
+        Me.ReportDayBegin(c) = Now
         Me.AdvanceLimitOrderAvaliable(c) = True
         Me.LimitOrderAvaliable(c) = True
+        Me.OneDayLimitOrderAvaliable(c) = True
+        Me.OneWeekLimitOrderAvaliable(c) = True
         Me.AutoCutMargin(c) = False
         Me.AutoDeleteOneDayLimitOrder(c) = False
         Me.AutoDeleteOneWeekLimitOrder(c) = False

@@ -96,6 +96,17 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub A_fresh_server_holds_the_sample_rows()
+        Dim groups = RC.Query(SF.FXSO.ProductGroup).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(SF.FXSO.ProductGroup.ProductGroupName.Alias)))
+        Assert.Equal({"Forex", "Future"}, groups.OrderBy(Function(n) n).ToArray())
+        Assert.Equal(14, RC.Query(SF.FXSO.Product).Rows.Count)
+        Assert.Equal(28, RC.Query(SF.FXSO.InterestRate).Rows.Count)
+        Dim s = SF.FXSO.SystemSetting
+        Assert.True(s.OneDayLimitOrderAvaliable(RC) And s.OneWeekLimitOrderAvaliable(RC))
+        Assert.Equal(Today, s.ReportDayBegin(RC))
+    End Sub
+
+    <Fact>
     Public Sub System_settings_through_the_connection_and_by_message()
         Dim s = SF.FXSO.SystemSetting
         s.DontDealDiff(RC) = 17

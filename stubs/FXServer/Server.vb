@@ -68,8 +68,7 @@ Public Class Server
     End Sub
 
     ''' <summary>What the library's sample rows leave out, so that a fresh server can register a
-    ''' demo account and take a limit order: an agent (the demo template needs one), the DemoUser
-    ''' template, and the EURUSD and USDJPY products of a Forex group.</summary>
+    ''' demo account: an agent (the demo template needs one) and the DemoUser template.</summary>
     Private Sub Seed(ByVal fx As FXS, ByVal db As MariaConnection)
         fx.Agent.User_id.InputString = "Agent1"
         fx.Agent.Password.InputString = "Agent1p"
@@ -83,23 +82,6 @@ Public Class Server
         t.Agent.InputString = "Agent1"
         t.IsSupend.InputString = "false"
         db.InsertRecord(t).ListError()
-        fx.ProductGroup.ProductGroupName.InputString = "Forex"
-        fx.ProductGroup.Color.InputString = ""
-        db.InsertRecord(fx.ProductGroup).ListError()
-        Dim p = fx.Product
-        For Each name In {"EURUSD", "USDJPY"}
-            CTC(p).Reset()
-            For Each f In {p.ProductName, p.NameFromPriceServer, p.NickNameToClient, p.NickNameToDealer, p.NickNameToClientWithLanguage, p.ProductDescription}
-                f.InputString = name
-            Next
-            p.ProductGroup.InputString = "Forex"
-            p.Isdirect.InputString = (name = "EURUSD").ToString()
-            p.IsUpdateDayHighLow.InputString = "true"
-            p.DefaultProduct.InputString = "true"
-            p.Digit.InputString = If(name = "EURUSD", "4", "2")
-            p.ContractSize.InputString = "100000"
-            db.InsertRecord(p).ListError()
-        Next
     End Sub
 
     Private Sub AcceptLoop()
