@@ -97,7 +97,9 @@ Public Class DealingTests
         Dim changed As New Replies(Of ChangePasswordResult)
         AddHandler client.ChangePasswordResult, AddressOf changed.Add
         client.Send(New ClientSetting With {.SettingDealLots = 4, .SettingDealType = ISEnumAutoNewPliq.AutoNewPliqtSatus.Pliq, .SettingLimitBuyOrSell = True})
+        client.Send(New SaveCurrnecy With {.ControlName = "Main", .Product = "USDJPY"})
         client.Send(New SaveCurrnecy With {.ControlName = "Main", .Product = "EURUSD"})
+        client.Send(New SaveCurrnecy With {.ControlName = "Second", .Product = "USDJPY"})
         client.Send(New ChangePassowrd With {.password = "new2"})
         changed.Take()
         client.CloseConnection()
@@ -107,6 +109,8 @@ Public Class DealingTests
         Assert.False(r.OK)
         client = Server.Login(LoginRole.Client, "C2", "new2", r)
         Assert.True(r.OK)
+        Dim pp = SF.FXSO.ProductPosition
+        Assert.Equal({"Main EURUSD", "Second USDJPY"}, r.ProductPosition.Rows.Cast(Of DataRow).Select(Function(x) x(pp.ControlName.Alias) & " " & x(pp.Product.Alias)).OrderBy(Function(x) x).ToArray())
         Dim c = SF.FXSO.clientUser
         Dim row = client.RC.Query(c, New ISOperator(c.User_id, "C2", OperatorType.Equal, False)).Rows(0)
         Assert.Equal(4D, CDec(row(c.SettingDealLots.Alias)))

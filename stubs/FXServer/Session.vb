@@ -28,9 +28,9 @@ Public Class Session
 
     Private Sub Conn_MessageArrived(ByVal sender As ConnectionManaged, ByVal m As UserMessage) Handles Conn.MessageArrived
         Try
-            ' Late bound: the Handle overload of the message's own type, if there is one.
+            ' Late bound: the Handle overload of the message's own type; a message with none is taken quietly.
             Handle(CObj(m))
-        Catch ex As MissingMemberException
+        Catch ex As Reflection.AmbiguousMatchException
         Catch ex As Exception
             Console.Error.WriteLine(ex)
         End Try
@@ -354,6 +354,19 @@ Public Class Session
                        c.SettingLimitType.InputString = m.SettingLimitType.ToString()
                        c.SettingLimitBuyOrSell.InputString = m.SettingLimitBuyOrSell.ToString()
                    End Sub)
+    End Sub
+
+    ''' <summary>The control's product in the user's ProductPosition row, given back at the next login.</summary>
+    Public Sub Handle(ByVal m As SaveCurrnecy)
+        Dim p = Sys.ProductPosition
+        p.User_id.InputString = User
+        p.ControlName.InputString = m.ControlName
+        p.Product.InputString = m.Product
+        If Db.PrimaryKeyExist(p) Then
+            Db.UpdateRecordWithoutTransaction(p).ListError()
+        Else
+            Db.InsertRecord(p).ListError()
+        End If
     End Sub
 #End Region
 
