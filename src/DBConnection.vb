@@ -126,6 +126,12 @@ Public Class DBconnection
 
         RQ.TableName = CTC(t).Name
         RQ.InputString = PackToInputStringToArray(t)
+        If UpdateFields IsNot Nothing Then
+            ReDim RQ.UpdateFields(UpdateFields.Size - 1)
+            For i = 1 To UpdateFields.Size
+                RQ.UpdateFields(i - 1) = UpdateFields.elements(i).Name
+            Next
+        End If
         OperationDone.Reset()
         If Client.Send(RQ) = False Then
             Throw New ConnectionDisconnectedException
@@ -212,7 +218,6 @@ Public Class DBconnection
             Throw New ConnectionDisconnectedException
         End If
         OperationDone.WaitOne()
-        ' The returned ISError is always new and empty, whatever the reply was.
-        Return (New ISError)
+        Return Err
     End Function
 End Class

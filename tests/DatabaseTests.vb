@@ -59,6 +59,7 @@ Public Class DatabaseTests
 
         Assert.Equal(0, RC.DeleteRecord(d).Size)
         Assert.Equal(ErrorType.DeletePrimaryKeyNotExist, RC.DeleteRecord(d).ErrorCode(1))
+        Assert.Equal(ErrorType.GetFromDatabasetoInputStringPrimaryKeyNotExist, RC.GetFromDatabaseToInputString(d).ErrorCode(1))
         Assert.Equal(ErrorType.UpdatePrimaryKeyNotExist, RC.UpdateRecordWithoutTransaction(d).ErrorCode(1))
         Assert.Equal(0, RC.Query(d, Where(d.User_id, "DealerX")).Rows.Count)
 
@@ -74,7 +75,21 @@ Public Class DatabaseTests
         Assert.Equal(ErrorType.NumberShouldNumberFormat, e.ErrorCode(1))
         dep.Amount.InputString = "12.25"
         Assert.Equal(0, RC.InsertRecord(dep).Size)
-        Assert.Equal(12.25D, CDec(RC.Query(dep, Where(dep.User_id, "C1")).Rows(0)(dep.Amount.Alias)))
+        Dim id As Long = RC.LastInsertID()
+        ' Only the chosen field is written.
+        dep.DepositNumber.InputString = id.ToString()
+        dep.Amount.InputString = "99"
+        dep.Description.InputString = "e"
+        Dim chosen As New ISFieldArray
+        chosen.Add(dep.Description)
+        Assert.Equal(0, RC.UpdateRecordWithoutTransaction(dep, chosen).Size)
+        Dim row = RC.Query(dep, Where(dep.User_id, "C1")).Rows(0)
+        Assert.Equal(id, CLng(row(dep.DepositNumber.Alias)))
+        Assert.Equal(12.25D, CDec(row(dep.Amount.Alias)))
+        Assert.Equal("e", CStr(row(dep.Description.Alias)))
+        ' Raw SQL in the client's Access dialect: a #date# literal and dateadd.
+        Dim nextDay As New ISOperator(New ISDateAdd(DateInterval.Day, New ISExpression(1), New ISExpression(dep.SystemDate)), "2020-02-01", OperatorType.Equal, False)
+        Assert.Equal(12.25D, CDec(RC.Query("select Amount from Deposit where " & nextDay.Generate(RC.DBVersion)).Rows(0)(0)))
     End Sub
 
     <Fact>
@@ -93,6 +108,36 @@ Public Class DatabaseTests
         RC.Execute("delete from DealerUser where User_id = 'DealerT'")
         Assert.Equal(0, RC.Query(d, Where(d.User_id, "DealerT")).Rows.Count)
         Assert.Throws(Of Exception)(Sub() RC.Execute("delete from NoSuchTable"))
+    End Sub
+
+    Private Class Scratch
+        Inherits ISTable
+        Public Id As New ISNumber("Id", Me, NumberType.IntegerNumber, False, "0", False, True, True)
+        Public Name As New ISString("Name", Me)
+        Public Price As New ISNumber("Price", Me, NumberType.DecimalNumber, True)
+        Public Count As New ISNumber("Count", Me, NumberType.IntegerNumber, True)
+        Public Big As New ISNumber("Big", Me, NumberType.LongNumber, True)
+        Public Flag As New ISBoolean("Flag", Me)
+        Public Sub New(ByVal s As ISystem)
+            MyBase.New("Scratch", "Scratch", s)
+            CTC(Me).GiveFieldNameAndAlias()
+            CTC(Me).ActivateTables()
+            CTC(Me).ActivateFields()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub A_table_is_created_and_dropped_through_the_connection()
+        Dim sys As New ISystem
+        Dim scratch As New Scratch(sys)
+        Assert.Equal(0, sys.CreateTable(RC, False).Size)
+        RC.Execute("insert into Scratch(Name,Price,Count,Big,Flag) values ('a',1.5,2,12345678901,true)")
+        Dim row = RC.Query("select Price,Big,Flag from Scratch").Rows(0)
+        Assert.Equal(1.5D, CDec(row(0)))
+        Assert.Equal(12345678901D, CDec(row(1)))
+        Assert.True(CBool(row(2)))
+        Assert.Equal(0, sys.DropTable(RC).Size)
+        Assert.Throws(Of Exception)(Function() RC.Query("select Id from Scratch"))
     End Sub
 
     <Fact>
@@ -116,16 +161,11 @@ Public Class DatabaseTests
         Assert.Equal("Z", s.DemoUserPrefix(RC))
         s.DemoUserPrefix(RC) = "D"
 
-        Dim tcp As New TcpClient
-        tcp.Connect(IPAddress.Loopback, Server.Port)
-        Dim c As New FXClientConnection(New SocketManagedU.Socket(tcp), Nothing, SF.FXSO)
-        c.Start()
-        s.AlertLotsSet(c, 8.5D)
+        s.AlertLotsSet(CType(Server.Staff.S, FXClientConnection), 8.5D)
         Dim deadline = Now.AddSeconds(10)
         Do Until s.AlertLots(RC) = 8.5D OrElse Now > deadline
             Thread.Sleep(50)
         Loop
         Assert.Equal(8.5D, s.AlertLots(RC))
-        c.Close()
     End Sub
 End Class

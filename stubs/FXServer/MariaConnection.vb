@@ -17,6 +17,27 @@ Public Class MariaConnection
         Command("set session sql_mode = concat(@@sql_mode, ',MSSQL')").ExecuteNonQuery()
     End Sub
 
+    Private Shared ReadOnly AccessTypes As New Dictionary(Of String, String) From {
+        {"text", "varchar(255)"}, {"long", "int"}, {"currency", "decimal(19,4)"}, {"decimal", "decimal(18,0)"},
+        {"yesno", "bool"}, {"autoincrement", "int auto_increment"}}
+    Private Shared ReadOnly Units As New Dictionary(Of String, String) From {
+        {"s", "second"}, {"m", "minute"}, {"h", "hour"}, {"d", "day"}, {"M", "month"}, {"y", "year"}}
+    ' dateadd ('u',n,d): n runs to the first comma outside brackets, d to the closing bracket.
+    Private Shared ReadOnly AccessDateAdd As New Regex("dateadd \('(\w)',(?<n>(?>[^(),]+|\((?<o>)|\)(?<-o>)|(?(o),|(?!)))*),(?<d>(?>[^()]+|\((?<o>)|\)(?<-o>))*)(?(o)(?!))\)", RegexOptions.IgnoreCase)
+
+    ''' <summary>The Access constructs that the client's AccessV dialect writes into raw SQL, as
+    ''' MariaDB reads them: #date# literals, dateadd and CREATE TABLE's column types.</summary>
+    Public Shared Function FromAccess(ByVal sql As String) As String
+        sql = Regex.Replace(sql, "#(\d{4}-\d\d-\d\d(?: \d\d:\d\d:\d\d)?)#", "'$1'")
+        Do While AccessDateAdd.IsMatch(sql)
+            sql = AccessDateAdd.Replace(sql, Function(x) "DATE_ADD(" & x.Groups("d").Value & ", INTERVAL " & x.Groups("n").Value & " " & Units(x.Groups(1).Value) & ")")
+        Loop
+        If sql.StartsWith("create table ", StringComparison.OrdinalIgnoreCase) Then
+            sql = Regex.Replace(sql, " (text|long|currency|decimal|yesno|autoincrement),", Function(x) " " & AccessTypes(x.Groups(1).Value) & ",")
+        End If
+        Return sql
+    End Function
+
     Private Function Command(ByVal sql As String) As MySqlCommand
         Dim c As MySqlCommand = Conn.CreateCommand()
         c.CommandText = sql

@@ -147,13 +147,13 @@ Public Class Session
     End Sub
 
     Public Sub Handle(ByVal m As RequestQuery)
-        AnswerQuery(Function() Db.Query(m.Query, If(m.DT, New DataTable)))
+        AnswerQuery(Function() Db.Query(MariaConnection.FromAccess(m.Query), If(m.DT, New DataTable)))
     End Sub
 
     Public Sub Handle(ByVal m As ExecuteNonQuery)
         Dim r As New ExecuteNonQueryResult
         Try
-            Db.Execute(m.c, m.MustThrowException, m.writelog)
+            Db.Execute(MariaConnection.FromAccess(m.c), m.MustThrowException, m.writelog)
         Catch ex As Exception
             r.ErrorString = ex.Message
         End Try
@@ -164,13 +164,20 @@ Public Class Session
         Answer(Function()
                    Dim t As ISTable = Sys.FoundBaseTableInstance(m.TableName)
                    SF.ChangeArrayToInputString(t, m.InputString)
+                   Dim fields As ISFieldArray = Nothing
+                   If m.UpdateFields IsNot Nothing Then
+                       fields = New ISFieldArray
+                       For Each f In Enumerable.Range(1, CTC(t).Fields.Size).Select(Function(i) CTC(t).Fields.elements(i)).Where(Function(x) m.UpdateFields.Contains(x.Name))
+                           fields.Add(f)
+                       Next
+                   End If
                    Select Case m.OperationType
                        Case QuabeTecOperationType.Insert
                            Return Db.InsertRecord(t)
                        Case QuabeTecOperationType.Update
-                           Return Db.UpdateRecordWithoutTransaction(t)
+                           Return Db.UpdateRecordWithoutTransaction(t, fields)
                        Case QuabeTecOperationType.UpdateIncludePrimary
-                           Return Db.UpdateRecordWithoutTransaction(t, Nothing, True)
+                           Return Db.UpdateRecordWithoutTransaction(t, fields, True)
                        Case QuabeTecOperationType.Delete
                            Return Db.DeleteRecord(t)
                        Case Else

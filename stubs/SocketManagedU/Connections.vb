@@ -146,7 +146,7 @@ End Class
 ''' while IsDoReconnect is set.
 ''' </summary>
 Public Class ClientProcess
-    Protected WithEvents S As ClientConnection
+    Public WithEvents S As ClientConnection
     Public IsDoReconnect As Boolean
     Private priIsReconnect As Boolean
     Private ReadOnly Addresses As String(), Port, FirstTry, ReconnectSecond As Integer
