@@ -1124,11 +1124,6 @@ Partial Public Class LWClass
     Public HH As String = "--"
 #Region "Added For International Leanguage Support"
 
-    ''' <summary>
-    ''' In this region only the Chinese texts use {0}, mostly at the start. The English and Thai
-    ''' texts here have no placeholder, and String.Format ignores an unused argument. The field name
-    ''' therefore shows only in the languages whose text contains {0}.
-    ''' </summary>
     Public ISBooleanShouldTrueOrFalse() As String = New String() {"Please input true or false for the field {0}", "{0}欄位請輸入是或否！", "{0}栏位请输入是或否！", "กรุณาใส่จริงหรือเท็จสำหรับเขตข้อมูล {0}"}
     Public ISDateTimeShouldDateFormat() As String = New String() {"Please input a valid date time for the field {0}", "{0}欄位請輸入日期時間！", "{0}栏位请输入日期时间！", "กรุณาใส่วันเวลาที่ถูกต้องสำหรับเขตข้อมูล {0}"}
     ''' <summary>
