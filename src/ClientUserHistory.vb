@@ -34,7 +34,7 @@ Public Class ClientUserHistory
     Public Agent As New ISString(LW.Agent(LW.L), Me, "", False, False, True, True)
     Public InDeposit As New ISNumber(LW.InDeposit(LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
     Public OutDeposit As New ISNumber(LW.OutDeposit(LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
-    Public DayCommissionValue As New ISNumber(LW.Commission(LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
-    Public NightCommissionValue As New ISNumber(LW.Commission(LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public DayCommissionValue As New ISNumber(LW.DayCommissionValue(LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
+    Public NightCommissionValue As New ISNumber(LW.NightCommissionValue(LW.L), Me, NumberType.DecimalNumber, True, "0", False, False, False, False)
     Public ForeignClientUser As New ClientUser
 End Class
