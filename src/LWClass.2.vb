@@ -53,8 +53,8 @@ Partial Public Class LWClass
     ''' </summary>
     Public TransactionNumberSimple() As String = New String() {"Number", "成交編號", "成交编号", "หมายเลข"}
     Public PliqTransactionNumber() As String = New String() {"Pliq Transaction", "止賺蝕成交編號", "止赚蚀成交编号", "Pliq Transaction"}
-    Public SellTransactionNumber() As String = New String() {"Sell Transaction", "賣編號", "卖编号", "รหัสซื้อ"}
-    Public BuyTransactionNumber() As String = New String() {"Buy Transaction", "買編號", "买编号", "รหัสขาย"}
+    Public SellTransactionNumber() As String = New String() {"Sell Transaction", "賣編號", "卖编号", "รหัสขาย"}
+    Public BuyTransactionNumber() As String = New String() {"Buy Transaction", "買編號", "买编号", "รหัสซื้อ"}
     Public TransactionDate() As String = New String() {"Transaction Date", "成交日期", "成交日期", "วันที่ซื้อขาย"}
     ''' <summary>
     ''' Product is captioned 貨幣 (currency) in Chinese, and the later Product* captions follow the
@@ -129,7 +129,7 @@ Partial Public Class LWClass
     Public PlaceDate() As String = New String() {"Place Date", "新增日期", "新增日期", "เพิ่มวันที่"}
     Public UpdateDate() As String = New String() {"Update Date", "修改日期", "修改日期", "แก้ไขวันที่"}
     Public ReachedDate1() As String = New String() {"Reached Date1", "到價日期1", "到价日期1", "Reached Date1"}
-    Public ReachedDate2() As String = New String() {"Reached Date2", "到價日期1", "到价日期2", "Reached Date2"}
+    Public ReachedDate2() As String = New String() {"Reached Date2", "到價日期2", "到价日期2", "Reached Date2"}
     Public ReachedDate() As String = New String() {"Reached Date", "到價日期", "到价日期", "วันที่ของราคา"}
     Public DeleteDate() As String = New String() {"Delete Date", "刪除價日期", "删除价日期", "ลบราคา"}
     Public IsDeleted() As String = New String() {"Is Deleted", "是否已刪", "是否已删", "ต้องการลบออกหรือไม่"}
@@ -266,8 +266,8 @@ Partial Public Class LWClass
     Public SumInterest() As String = New String() {"Interest", "總息口", "总息口", "ดอกเบี้ย"}
     Public MonthlyDeposit() As String = New String() {"Monthly Deposit", "本月入金", "本月入金", " รวมยอดเงินฝากประจำเดือน"}
     Public MonthlyAdjust() As String = New String() {"Monthly Adjust", "本月修正", "本月修正", "ปรับปรุงประจำเดือน"}
-    Public AllDeposit() As String = New String() {"Monthly Deposit", "總入金", "总入金", " เงินฝากสุทธิ"}
-    Public AllAdjust() As String = New String() {"Monthly Adjust", "總修正", "总修正", "ปรับปรุงประจำเดือน"}
+    Public AllDeposit() As String = New String() {"Total Deposit", "總入金", "总入金", " เงินฝากสุทธิ"}
+    Public AllAdjust() As String = New String() {"Total Adjust", "總修正", "总修正", "ปรับปรุงประจำเดือน"}
     Public MonthlySettled() As String = New String() {"Monthly Settled", "即月平倉單", "即月平仓单", "การตัดตั๋วประจำเดือน"}
     ''' <summary>
     ''' FX and LLG are kept as literal letters inside every language's text.
@@ -290,8 +290,8 @@ Partial Public Class LWClass
     ''' </summary>
     Public NowPrice() As String = New String() {"Now Price", "現價", "现价", "   ราคาปัจจุบัน"}
     Public SpotPrice() As String = New String() {"Spot Price", "現價", "现价", "    ราคา"}
-    Public Sell() As String = New String() {"Sell", "賣", "卖", "  ซื้อ"}
-    Public Buy() As String = New String() {"Buy", "買", "买", "  ขาย"}
+    Public Sell() As String = New String() {"Sell", "賣", "卖", "  ขาย"}
+    Public Buy() As String = New String() {"Buy", "買", "买", "  ซื้อ"}
     Public Pliq() As String = New String() {"Pliq", "平倉", "平仓", "  ซื้อขาย"}
     Public NonSettledContract() As String = New String() {"Open Position", "未平倉合約", "未平仓合约", " เปิดการซื้อขาย"}
     Public SettledContract() As String = New String() {"Settled Contract", "平倉合約", "平仓合约", " ปลดตั๋วสัญญา"}
@@ -348,7 +348,7 @@ Partial Public Class LWClass
     ''' LotShouldbeTheMultiplierOf2. In Chinese that reads 數量必須以 + 0.5 + 為倍數!.
     ''' </summary>
     Public LotShouldbeTheMultiplierOf1() As String = New String() {" lot should be the multiplier of ", "數量必須以", "数量必须以", " จำนวนตั๋วควรจะ"}
-    Public LotShouldbeTheMultiplierOf2() As String = New String() {Exq, "為倍數!", "为倍数!"}
+    Public LotShouldbeTheMultiplierOf2() As String = New String() {"!", "為倍數!", "为倍数!", "!"}
     Public LotShouldBeLargerThan() As String = New String() {" lot should be larger than", "手數需要大於", "手数需要大于", " lot should be larger than"}
     ''' <summary>
     ''' The Chinese texts for price input are word for word the lot versions. Only the English names
@@ -431,7 +431,7 @@ Partial Public Class LWClass
     ''' Second has a leading space in English so it can follow a number directly, as in "30
     ''' Second(s)". The Chinese 秒 has no space.
     ''' </summary>
-    Public Second() As String = New String() {" Second(s)", "秒", "秒", "นาที"}
+    Public Second() As String = New String() {" Second(s)", "秒", "秒", "วินาที"}
     ''' <summary>
     ''' SecondSimple is the short English form, " Sec". The Chinese is the same as Second.
     ''' </summary>
@@ -462,7 +462,7 @@ Partial Public Class LWClass
 
     Public CreatingLimitOrderIsSuccess() As String = New String() {"Creating limit order is success!", "新增限價單成功!", "新增限价单成功!", "การซื้อขายสำเร็จ"}
     Public UserIsNotExistCreateLimitOrderIsFail() As String = New String() {"User is not exist!  Create limit order is fail!", "用戶不存在，新增限價單失敗!", "用户不存在，新增限价单失败!", "คำสั่งซื้อผิดพลาด เนื่องจากผู้ใช้ไม่ได้อยู่ในระบบ"}
-    Public MarginIsNotEnoughCreateLimitOrderIsFail() As String = New String() {"Margin is not enough!  Create limit order is fail!", "保證金不足夠，新增限價單失敗!", "保证金不足够，新增限价单失败!"}
+    Public MarginIsNotEnoughCreateLimitOrderIsFail() As String = New String() {"Margin is not enough!  Create limit order is fail!", "保證金不足夠，新增限價單失敗!", "保证金不足够，新增限价单失败!", " คำสั่งซื้อใหม่ล้มเหลว เนื่องจากเงินประกันไม่เพียงพอ"}
     Public CreatingLimitOrderIsFail() As String = New String() {"Creating limit order is fail!", "新增限價單失敗!", "新增限价单失败!", "คำสั่งซื้อขายใหม่ล้มเลวเนื่องจากเงินประกันไม่เพียงพอ"}
 
     ''' <summary>
@@ -515,10 +515,10 @@ Partial Public Class LWClass
     Public Setting() As String = New String() {"Setting", "設定", "设定", "การตั้งค่า"}
     Public ChangePassword() As String = New String() {"Change Password", "更改密碼", "更改密码", "เปลี่ยนรหัสผ่าน"}
     Public CreateLimitOrder() As String = New String() {"Create Limit Order", "下限價單", "下限价单", "ตั้งลิมิทราคาซื้อขาย"}
-    Public CreateAdvanceLimitOrder() As String = New String() {"Strong Limit Order", "下進階限價單", "下进阶限价单", "ตัดตั๋วการซื้อขาย"}
+    Public CreateAdvanceLimitOrder() As String = New String() {"Advanced Limit Order", "下進階限價單", "下进阶限价单", "ตัดตั๋วการซื้อขาย"}
     Public CreateStrongLimitOrder() As String = New String() {"Strong Limit Order", "下增強限價單", "下增强限价单", "ตัดตั๋วการซื้"}
     Public CreateLimitOrderIntrend() As String = New String() {"Create Limit Order", "新增限價單", "新增限价单", "ตั้งลิมิทราคาซื้อ ขาย"}
-    Public CreateAdvanceLimitOrderIntrend() As String = New String() {"Strong Limit Order", "新增進階限價單", "新增进阶限价单", "ตัดตั๋วการซื้อขาย"}
+    Public CreateAdvanceLimitOrderIntrend() As String = New String() {"Advanced Limit Order", "新增進階限價單", "新增进阶限价单", "ตัดตั๋วการซื้อขาย"}
     Public CreateStrongLimitOrderIntrend() As String = New String() {"Strong Limit Order", "新增增強限價單", "新增增强限价单", "ตัดตั๋วการซื้"}
 
     Public ConnectionStatus() As String = New String() {"Connection Status", "連線狀況", "连线状况", "สถานะการเชื่อมต่อ"}
@@ -597,7 +597,7 @@ Partial Public Class LWClass
 
 
     Public WindowsIsNotUpdateYouNeedDotNetFramework1_1ToRunThisAApplication() As String = New String() {"Windows is not update! You need .Net Framework 1.1 to run this application!", "視窗尚未更新，閣下需安裝.Net Framework 1.1 才能運行此應用程序", "视窗尚未更新，阁下需安装.Net Framework 1.1 才能运行此应用程序", "วินโด้ไม่อัพเดท คุณควรลงโปรแกรมNet Framework 1.1ถึงจะสามารถเข้าสู่ระบบได้"}
-    Public WindowsIsNotUpdateYouNeedDotNetFramework2_0ToRunThisAApplication() As String = New String() {"Windows is not update! You need .Net Framework 2.0 to run this application!", "視窗尚未更新，閣下需安裝.Net Framework 2.0 才能運行此應用程序", "视窗尚未更新，阁下需安装.Net Framework 1.1 才能运行此应用程序", "วินโด้ไม่อัพเดท คุณควรลงโปรแกรมNet Framework 2.0ถึงจะสามารถเข้าสู่ระบบได้ ถ้าหากยังไมได้ควรจะลง Net Framework 1.1ก่อน"}
+    Public WindowsIsNotUpdateYouNeedDotNetFramework2_0ToRunThisAApplication() As String = New String() {"Windows is not update! You need .Net Framework 2.0 to run this application!", "視窗尚未更新，閣下需安裝.Net Framework 2.0 才能運行此應用程序", "视窗尚未更新，阁下需安装.Net Framework 2.0 才能运行此应用程序", "วินโด้ไม่อัพเดท คุณควรลงโปรแกรมNet Framework 2.0ถึงจะสามารถเข้าสู่ระบบได้ ถ้าหากยังไมได้ควรจะลง Net Framework 1.1ก่อน"}
     Public YouCanUpdateYourWindowsThroughThisHomePage() As String = New String() {"You can update your windows throught this homepage!", "閣下可到以下網頁更新你的視窗:", "阁下可到以下网页更新你的视窗:", "คุณสามารถที่จะไปหน้าเว๊ปไซด์เพื่ออัพเดทหน้าวินโด้ของคุณ"}
 
     ''' <summary>
@@ -649,7 +649,7 @@ Partial Public Class LWClass
     Public Chart() As String = New String() {"Chart", "圖表", "图表", "กราฟ"}
 
     Public Pending() As String = New String() {"Pending", "等候", "等候", "กำลังดำเนินงาน"}
-    Public ClickForDetail() As String = New String() {"Click For Detail", "點擊觀看", "", "คลิ๊กเพื่อดูรายละเอียด"}
+    Public ClickForDetail() As String = New String() {"Click For Detail", "點擊觀看", "点击观看", "คลิ๊กเพื่อดูรายละเอียด"}
     Public Seq() As String = New String() {"Seq", "序號", "序号", "Seq"}
 
     Public All() As String = New String() {"All", "全部", "全部", "ทั้งหมด"}
@@ -802,7 +802,7 @@ Partial Public Class LWClass
     Public ConnectionServerNoResponse() As String = New String() {"Server No Response", "伺服器沒有回應", "伺服器没有回应", "Server No Response"}
     Public ConnectionClientNoResponse() As String = New String() {"Client No Response", "用戶沒有反應", "用户没有反应", "Client No Response"}
     '=========================Message=================================================
-    Public Dealer() As String = New String() {"Dealere", "交易員", "交易员"}
+    Public Dealer() As String = New String() {"Dealer", "交易員", "交易员", "Dealer"}
     Public Content() As String = New String() {"Content", "內容", "内容", "เนื้อหา"}
     Public MessageType() As String = New String() {"MessageType", "信息內容", "信息内容", " ชนิดของข้อความ"}
     Public NewsNumber() As String = New String() {"News Number", "新聞編號", "新闻编号", "เลขที่ข่าว"}
@@ -1105,7 +1105,7 @@ Partial Public Class LWClass
     ''' The Chinese texts add a bracketed recommendation that the English and Thai do not have.
     ''' </summary>
     Public ThisProgramIsAlreadyExistInSystemAreYouWantToCloseOtherProcess() As String = New String() {"This program is already exist in system. Are you want to close other process", "此程序已存在於系統中，你是否要關閉其他處理程序?(為確保系統穩定性，建議為是。)", "此程序已存在于系统中，你是否要关闭其他处理程序?(为确保系统稳定性，建议为是。)", "โปรแกรมนี้เป็นอยู่แล้วในระบบ คุณต้องการปิดกระบวนการอื่น ๆ"}
-    Public ReconnectFailPleaseReopenTheSystem() As String = New String() {"Reconnect Fail Please Reopen The System!", "重新連線次數過多請關閉再開!", "重新连线次数过多请关闭再开!", "กรุณาใส่จริงหรือเท็จสำหรับเขตข้อมูล"}
+    Public ReconnectFailPleaseReopenTheSystem() As String = New String() {"Reconnect Fail Please Reopen The System!", "重新連線次數過多請關閉再開!", "重新连线次数过多请关闭再开!", "เชื่อมต่อใหม่ไม่สำเร็จ กรุณาเปิดระบบใหม่!"}
 
     ''' <summary>
     ''' myL is a Long that starts at 0. It is not a per-language array like the other members.

@@ -275,6 +275,13 @@ Public Class OfflineTests
             SF.LW.L = oldL
         End Try
         Dim lw As New LWClass
+        ' Every caption has a word in each of the four languages; the Thai sell and buy read so.
+        For Each f In GetType(LWClass).GetFields().Where(Function(x) x.FieldType Is GetType(String()))
+            Dim words = CType(f.GetValue(lw), String())
+            Assert.True(words.Length = 4 AndAlso words.All(Function(w) w IsNot Nothing), f.Name)
+        Next
+        Assert.Equal("ขาย", Trim(lw.Sell(3)))
+        Assert.Equal("ซื้อ", Trim(lw.Buy(3)))
         Dim lwc As New LWCClass
         lwc.L = 2
         DLLSC.SetSC(lw, lwc)
