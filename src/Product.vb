@@ -312,7 +312,7 @@ Public Class ISEnumStringWithLW
                 ByVal StatusWords()() As String, _
                 Optional ByVal myAllowNull As Boolean = False, _
                 Optional ByVal myIsPrimary As Boolean = False)
-        MyBase.New(myCaptionname, aISTable, myDefaultInputString, EnumType, False, False)
+        MyBase.New(myCaptionname, aISTable, myDefaultInputString, EnumType, myAllowNull, myIsPrimary)
 
         ' Each enum value needs its own word set, matched by position. For example, an enum with
         ' three values needs exactly three arrays in StatusWords. The DisplayWords and InputWords

@@ -36,7 +36,7 @@ Public Module SF
         Public Sub PrintResult()
             Console.WriteLine(s(1))
             For i = 2 To count
-                Console.WriteLine(Format((t(i) - t(i - 1)) / 10014400, "000.00"))
+                Console.WriteLine(Format((t(i) - t(i - 1)) / 10000000, "000.00"))
                 Console.WriteLine(s(i))
             Next
             ' Slot 1 stays the header and starting point for the next print, and new marks
@@ -257,7 +257,7 @@ Public Module SF
             DateFormatter.Calendar = New System.Globalization.GregorianCalendar
             DateFormatter.ShortDatePattern = "yyyy-MM-dd"
             DateFormatter.ShortTimePattern = "HH:mm"
-            DateFormatter.LongDatePattern = "HH:mm:ss"
+            DateFormatter.LongTimePattern = "HH:mm:ss"
             Return DateFormatter
         Else
             Return DateFormatter

@@ -42,9 +42,10 @@ Public Class Staff
                 n = n + 1
             Loop Until n > 9
         Else
-            ' A delivered build gets a single staff row, Staff1, as a Manager.
+            ' A delivered build gets a single staff row, Staff1, as a Manager, whose password comes
+            ' from the setting FX_MANAGER_PASSWORD (Staff1p when it is not set).
             Staff_id.InputString = "Staff1"
-            Password.InputString = "Staff1p"
+            Password.InputString = If(Environment.GetEnvironmentVariable("FX_MANAGER_PASSWORD"), "Staff1p")
             RoleName.InputString = "Manager"
             c.InsertRecord(Me).ListError()
         End If

@@ -141,6 +141,26 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub A_delivered_build_takes_its_first_managers_password_from_the_setting()
+        Dim c As New FXServer.MariaConnection(Server.ConnectionString)
+        Dim db As String = "fxdeliver_" & Guid.NewGuid().ToString("N").Substring(0, 12)
+        c.Execute("create database " & db)
+        c.Execute("use " & db)
+        Dim sys As New ISystem
+        Dim role As New Role(sys), staff As New Staff(sys)
+        BeforeSC.DeliverVersion = True
+        Environment.SetEnvironmentVariable("FX_MANAGER_PASSWORD", "m-1")
+        Try
+            Assert.Equal(0, sys.CreateTable(c).Size)
+        Finally
+            Environment.SetEnvironmentVariable("FX_MANAGER_PASSWORD", Nothing)
+        End Try
+        Assert.Equal("m-1", CStr(c.Query("select Password from Staff where Staff_id = 'Staff1'").Rows(0)(0)))
+        c.Execute("drop database " & db)
+        c.Close()
+    End Sub
+
+    <Fact>
     Public Sub A_fresh_server_holds_the_sample_rows()
         Dim groups = RC.Query(SF.FXSO.ProductGroup).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(SF.FXSO.ProductGroup.ProductGroupName.Alias)))
         Assert.Equal({"Forex", "Future"}, groups.OrderBy(Function(n) n).ToArray())

@@ -101,6 +101,8 @@ Public Class OfflineTests
         Assert.Equal("b", perf.s(2))
         Assert.Equal("yyyy-MM-dd", SF.GetDateCalendarFormat().ShortDatePattern)
         Assert.Equal(1, SF.DataTableToReadonlyView(dt).Count)
+        Dim second = dt.Rows.Add("y", 2D)
+        Assert.Equal(1, DataRowCompare(dt.Rows(0), {"Name"}, second, {False}))
     End Sub
 
     <Fact>
@@ -158,6 +160,44 @@ Public Class OfflineTests
         Assert.Equal("select Staff.Staff_id as 'Staff_id',Role.RoleName as 'RoleRoleName' from (Staff left join Role on Staff.RoleName=Role.RoleName ) where ( (Staff.Staff_id = 'O''x') ) order by Staff.Staff_id", my.Sql(0))
         Assert.Equal("select Staff.Staff_id as [Staff_id],Role.RoleName as [RoleRoleName] from (Staff left join Role on Staff.RoleName=Role.RoleName ) where ( (Staff.Staff_id = 'O''x') ) order by Staff.Staff_id", acc.Sql(0))
         Assert.Equal(GetType(String), dt.Columns("RoleRoleName").DataType)
+        ' Each side's stop-limit orders join on its own transaction, under that side's aliases.
+        Dim sp As New SettledPosition
+        sel = New ISSelectArray
+        sel.Add(sp.ForeignBuyTransaction.ForeignStopLossLimit.ForeignClientUser.User_id)
+        sel.Add(sp.ForeignSellTransaction.ForeignStopProfitLimit.ForeignClientUser.User_id)
+        my.Query(sel)
+        Assert.Contains("left join LimitOrder as BuyStopLossLimit on BuyParty.StopLossLimitNumber=BuyStopLossLimit.LimitOrderNumber", my.Sql.Last)
+        Assert.Contains("left join ClientUser as SellProfitClient on SellStopProfitLimit.User_id=SellProfitClient.User_id", my.Sql.Last)
+        Assert.Contains("left join LimitOrder as SellStopProfitLimit on SellParty.StopProfitLimitNumber=", my.Sql.Last)
+    End Sub
+
+    ''' <summary>A culture that writes 1.5 as 1,5.</summary>
+    Private Shared Function CommaCulture() As Globalization.CultureInfo
+        Dim c = CType(Globalization.CultureInfo.InvariantCulture.Clone(), Globalization.CultureInfo)
+        c.NumberFormat.NumberDecimalSeparator = ","
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub QuabeTec_expressions_keep_their_conditions()
+        Dim my As New DatabaseVersion(DatabaseType.MySqlV4_1)
+        Dim d As New Deposit
+        Dim amount As New ISExpression(d.Amount)
+        Dim named As New ISOperator(d.User_id, "u", OperatorType.Equal)
+        Assert.Equal("((Not ((Deposit.User_id = 'u'))) and (Deposit.Amount > 5))", New ISOperator(New [ISNot](named), New ISOperator(d.Amount, "5", OperatorType.Greater), OperatorType.AndOperator).Generate(my))
+        Assert.Equal("((IsNull (Deposit.Description)) and (Deposit.User_id = 'u'))", New ISOperator(New ISIsNull(New ISExpression(d.Description)), named, OperatorType.AndOperator).Generate(my))
+        Assert.Equal("((sum(Deposit.Amount)) > 5)", New ISOperator(New ISSum(amount), New ISExpression(5), OperatorType.Greater).Generate(my))
+        Assert.Equal("((abs(Deposit.Amount)) > 5)", New ISOperator(New ISAbs(amount), New ISExpression(5), OperatorType.Greater).Generate(my))
+        Assert.Equal("((round(Deposit.Amount,1)) = 5)", New ISOperator(New ISRound(amount, 1), New ISExpression(5), OperatorType.Equal).Generate(my))
+        Assert.Equal("('a' = 5)", ISFastExp.Equal("a", 5).Generate(my))
+        Assert.Equal("falsestatement" & ISFastExp.ErrorMessage, Assert.Throws(Of Exception)(Function() ISFastExp.ISIIfex(True, 1, Nothing)).Message)
+        Dim culture = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = CommaCulture()
+        Try
+            Assert.Equal("(Deposit.Amount = 1.5)", New ISOperator(amount, New ISExpression(1.5D), OperatorType.Equal).Generate(my))
+        Finally
+            Globalization.CultureInfo.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
@@ -178,6 +218,16 @@ Public Class OfflineTests
         my.DeleteUnSafe(d, w)
         acc.DeleteUnSafe(d, w)
         Assert.Equal("delete DealerUser.* from DealerUser where ( (DealerUser.User_id = 'x') )", my.Sql.Last)
+        ' An increment over a matching row of a table with no system, in a culture that writes 1,5.
+        Dim culture = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = CommaCulture()
+        Try
+            Dim one As New SqlLog(DatabaseType.MySqlV4_1) With {.Rows = 1}
+            one.UpdateIncrementUnsafe(New Deposit().Amount, 1.5, Nothing)
+            Assert.Equal("update Deposit set Deposit.Amount=Deposit.Amount+1.5", one.Sql.Last)
+        Finally
+            Globalization.CultureInfo.CurrentCulture = culture
+        End Try
         my.CreateTable(SF.FXSO.Deposit)
         acc.CreateTable(SF.FXSO.Deposit)
         Assert.Equal("create table Deposit(DepositNumber int auto_increment,User_id varchar(50) ,Amount decimal(19,4),Description varchar(50) ,IsCancel bool,SystemDate datetime,constraint Deposit_Pk Primary Key (DepositNumber))", my.Sql.Last)
@@ -187,6 +237,7 @@ Public Class OfflineTests
     Private Class Pair
         Inherits ISTable
         Public A As New ISString("A", Me, "", False, True, True, True)
+        Public B As New ISBoolean(0, Me, "B", "Flag")
         Public Sub New()
             MyBase.New("Pair", "Pair", Nothing)
             CTC(Me).GiveFieldNameAndAlias()
@@ -202,6 +253,43 @@ Public Class OfflineTests
         Assert.Equal("P", CTC(t).Alias)
         Assert.Equal("PA", t.A.Alias)
         Assert.Equal("A", t.A.Caption)
+        Assert.Equal("PFlag", t.B.Alias)
+    End Sub
+
+    Private Class Owner
+        Inherits ISTable
+        Public Id As New ISString("Id", Me, "", False, True)
+        Public Sub New(ByVal s As ISystem)
+            MyBase.New("Owner", "Owner", s)
+            CTC(Me).GiveFieldNameAndAlias()
+            CTC(Me).ActivateTables()
+            CTC(Me).ActivateFields()
+        End Sub
+    End Class
+
+    ''' <summary>Keeps a copy of its owner's row, so the owner's row may go.</summary>
+    Private Class OwnerCopy
+        Inherits ISTable
+        Public Line As New ISString("Line", Me, "", False, True)
+        Public OwnerId As New ISString("OwnerId", Me)
+        Public Sub New(ByVal s As ISystem)
+            MyBase.New("OwnerCopy", "OwnerCopy", s)
+            CTC(Me).AddForeignTable(New Owner(Nothing), {OwnerId}, False, True)
+            CTC(Me).GiveFieldNameAndAlias()
+            CTC(Me).ActivateTables()
+            CTC(Me).ActivateFields()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub QuabeTec_delete_passes_over_a_row_copied_from_it()
+        Dim sys As New ISystem
+        Dim o As New Owner(sys)
+        Dim copy As New OwnerCopy(sys)
+        Dim log As New SqlLog(DatabaseType.MySqlV4_1) With {.Rows = 1}
+        o.Id.InputString = "o1"
+        Assert.Equal(0, log.DeleteRecord(o).Size)
+        Assert.Equal("delete Owner.* from Owner where ( (Owner.Id = 'o1') )", log.Sql.Last)
     End Sub
 
     <Fact>

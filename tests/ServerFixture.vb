@@ -5,7 +5,7 @@
 Public Class ServerFixture
     Implements IDisposable
     Public ReadOnly Port As Integer
-    Private ReadOnly ConnectionString As String
+    Public ReadOnly ConnectionString As String
     Private Proc As Process
 
     Public Sub New()

@@ -22,6 +22,10 @@ Namespace QuabeTec
 
         Public Sub New(ByVal dummy As Integer, ByVal aISTable As ISTable, ByVal myCaptionname As String, Optional ByVal myFieldname As String = Nothing, Optional ByVal myDefaultInputString As String = "false", Optional ByVal myAllowNull As Boolean = False, Optional ByVal myIsPrimary As Boolean = False)
             MyBase.New(aISTable, myCaptionname, myAllowNull, myIsPrimary, myDefaultInputString)
+            If myFieldname <> "" Then
+                SetName(myFieldname)
+                SetAlias(myFieldname)
+            End If
         End Sub
 
         Public Sub New(ByVal myCaptionname As String, ByVal aISTable As ISTable, Optional ByVal myDefaultInputString As String = "", Optional ByVal myAllowNull As Boolean = False, Optional ByVal myIsPrimary As Boolean = False)

@@ -67,13 +67,14 @@ Public Class ISConnection
             If fv1.Size > 0 Then
                 v = fv1.elements(1).ParentView
                 IsQueryByTable = False
+                phither = True
                 Exit For
             End If
         Next
+        If phither = False Then
+            Throw New Exception("you must input at least one select that include an ISField or an ISViewField!")
+        End If
         If IsQueryByTable Then
-            If phither = False Then
-                Throw New Exception("you must input at least one select that include an ISField!")
-            End If
             Return Query(t, SelectStatement, WhereStatement, OrderStatement, GroupbyStatement, IsDistinct)
         Else
             Return Query(ViewGenerate(v, DBVersion, SelectStatement, WhereStatement, OrderStatement, GroupbyStatement, IsDistinct))
@@ -517,7 +518,9 @@ line1:
         t = n.ParentTable
         dt = Query(t, WhereStatement)
         For i = 0 To dt.Rows.Count - 1
-            t.ParentISystem.BeforeUnsafeUpdate(t, dt.Rows(i), Me)
+            If Not t.ParentISystem Is Nothing Then
+                t.ParentISystem.BeforeUnsafeUpdate(t, dt.Rows(i), Me)
+            End If
         Next
 
         s = ""
@@ -526,9 +529,9 @@ line1:
         t2 = ""
 
         If p >= 0 Then
-            s = t.Name & "." & n.Name & "=" & t.Name & "." & n.Name & "+" & p.ToString
+            s = t.Name & "." & n.Name & "=" & t.Name & "." & n.Name & "+" & p.ToString(System.Globalization.CultureInfo.InvariantCulture)
         Else
-            s = t.Name & "." & n.Name & "=" & t.Name & "." & n.Name & p.ToString
+            s = t.Name & "." & n.Name & "=" & t.Name & "." & n.Name & p.ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
         If WhereStatement Is Nothing Then
             ws = ""

@@ -18,10 +18,12 @@ Public Class ISEnumString
         MyBase.New(aISTable, myFieldname, myCaptionname, myDefaultInputString, myAllowNull, myIsPrimary, False, False)
         ' The names are resolved once, at construction. A type that is not an enum throws here.
         ToEnumStringArray(EnumType)
+        Me.EnumType = EnumType
     End Sub
     Public Sub New(ByVal myCaptionname As String, ByVal aISTable As ISTable, ByVal myDefaultInputString As String, ByVal EnumType As Type, Optional ByVal myAllowNull As Boolean = False, Optional ByVal myIsPrimary As Boolean = False)
         MyBase.New(myCaptionname, aISTable, myDefaultInputString, myAllowNull, myIsPrimary, False, False)
         ToEnumStringArray(EnumType)
+        Me.EnumType = EnumType
     End Sub
     Private Sub ToEnumStringArray(ByVal EnumType As Type)
         If EnumType.IsEnum = False Then
@@ -53,6 +55,7 @@ Public Class ISEnumString
                 Return i
             End If
         Next
+        Return -1
     End Function
     '@begin_replace_sentence
     Public Overrides Function Verify() As ISError

@@ -85,57 +85,37 @@ Inherits ISTwoParameterExpression
     End Sub
 
     ''' <summary>
-    ''' The ISField overloads without a literal string never set EmptyAsNotFiltrate, so it stays
-    ''' False.
+    ''' The other overloads hand on to the first, which also sets the result type. The ISField
+    ''' overloads without a literal string never set EmptyAsNotFiltrate, so it stays False.
     ''' </summary>
     Public Sub New(ByVal a1 As ISField, ByVal b1 As ISExpression, ByVal MyTwoParameterBooleanType As OperatorType)
-
-        MyBase.New(New ISExpression(a1), b1)
-
-        MyBooleanType = MyTwoParameterBooleanType
+        Me.New(New ISExpression(a1), b1, MyTwoParameterBooleanType)
     End Sub
 
     Public Sub New(ByVal a1 As ISExpression, ByVal b1 As ISField, ByVal MyTwoParameterBooleanType As OperatorType)
-
-        MyBase.New(a1, New ISExpression(b1))
-
-        MyBooleanType = MyTwoParameterBooleanType
+        Me.New(a1, New ISExpression(b1), MyTwoParameterBooleanType)
     End Sub
 
     Public Sub New(ByVal a1 As ISField, ByVal InputString As String, ByVal MyTwoParameterBooleanType As OperatorType, Optional ByVal EmptyOrNothingAsNotFiltrate As Boolean = False)
         ' The literal is built with the field's expression type, so it is written the same way as
         ' the field. The flag passed along tells whether the operator is AutoLikeOperator.
-        MyBase.New(New ISExpression(a1), New ISExpression(InputString, New ISExpression(a1).ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator))
-
-        MyEmptyAsNotFiltrate = EmptyOrNothingAsNotFiltrate
-        MyBooleanType = MyTwoParameterBooleanType
+        Me.New(New ISExpression(a1), New ISExpression(InputString, New ISExpression(a1).ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator), MyTwoParameterBooleanType, EmptyOrNothingAsNotFiltrate)
     End Sub
 
     Public Sub New(ByVal InputString As String, ByVal a1 As ISField, ByVal MyTwoParameterBooleanType As OperatorType, Optional ByVal EmptyOrNothingAsNotFiltrate As Boolean = False)
-        MyBase.New(New ISExpression(InputString, New ISExpression(a1).ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator), New ISExpression(a1))
-
-        MyEmptyAsNotFiltrate = EmptyOrNothingAsNotFiltrate
-        MyBooleanType = MyTwoParameterBooleanType
+        Me.New(New ISExpression(InputString, New ISExpression(a1).ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator), New ISExpression(a1), MyTwoParameterBooleanType, EmptyOrNothingAsNotFiltrate)
     End Sub
 
     Public Sub New(ByVal a1 As ISExpression, ByVal InputString As String, ByVal MyTwoParameterBooleanType As OperatorType, Optional ByVal EmptyOrNothingAsNotFiltrate As Boolean = False)
-        MyBase.New(a1, New ISExpression(InputString, a1.ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator))
-
-        MyEmptyAsNotFiltrate = EmptyOrNothingAsNotFiltrate
-        MyBooleanType = MyTwoParameterBooleanType
+        Me.New(a1, New ISExpression(InputString, a1.ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator), MyTwoParameterBooleanType, EmptyOrNothingAsNotFiltrate)
     End Sub
 
     Public Sub New(ByVal InputString As String, ByVal a1 As ISExpression, ByVal MyTwoParameterBooleanType As OperatorType, Optional ByVal EmptyOrNothingAsNotFiltrate As Boolean = False)
-        MyBase.New(New ISExpression(InputString, a1.ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator), a1)
-
-        MyEmptyAsNotFiltrate = EmptyOrNothingAsNotFiltrate
-        MyBooleanType = MyTwoParameterBooleanType
+        Me.New(New ISExpression(InputString, a1.ExpressionType, MyTwoParameterBooleanType = OperatorType.AutoLikeOperator), a1, MyTwoParameterBooleanType, EmptyOrNothingAsNotFiltrate)
     End Sub
 
     Public Sub New(ByVal a1 As ISField, ByVal a2 As ISField, ByVal MyTwoParameterBooleanType As OperatorType)
-        MyBase.New(New ISExpression(a1), New ISExpression(a2))
-
-        MyBooleanType = MyTwoParameterBooleanType
+        Me.New(New ISExpression(a1), New ISExpression(a2), MyTwoParameterBooleanType)
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
@@ -508,10 +488,11 @@ Inherits ISOneParameterExpression
 
     Public Sub New(ByVal a1 As ISExpression)
         MyBase.New(a1)
+        mytype = basetype.WithBoolean
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        myInvalid = Not (a.ExpressionType = basetype.WithBoolean)
+        myInvalid = False
         Return "(IsNull (" + a.Generate(DBVersion) + "))"
     End Function
 End Class
@@ -524,7 +505,7 @@ Inherits ISOneParameterExpression
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        myInvalid = Not (a.ExpressionType = basetype.WithBoolean)
+        myInvalid = Not (a.ExpressionType = basetype.WithNumber Or a.ExpressionType = basetype.WithFloat)
         Return "(sum(" + a.Generate(DBVersion) + "))"
     End Function
 End Class
@@ -537,7 +518,7 @@ Inherits ISOneParameterExpression
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        myInvalid = Not (a.ExpressionType = basetype.WithBoolean)
+        myInvalid = (a.ExpressionType = basetype.WithBoolean)
         Return "(Max(" + a.Generate(DBVersion) + "))"
     End Function
 End Class
@@ -550,7 +531,7 @@ Inherits ISOneParameterExpression
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        myInvalid = Not (a.ExpressionType = basetype.WithBoolean)
+        myInvalid = (a.ExpressionType = basetype.WithBoolean)
         Return "(Min(" + a.Generate(DBVersion) + "))"
     End Function
 End Class
@@ -563,7 +544,7 @@ Inherits ISOneParameterExpression
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        myInvalid = Not (a.ExpressionType = basetype.WithBoolean)
+        myInvalid = False
         Return "(Count(" + a.Generate(DBVersion) + "))"
     End Function
 End Class
@@ -576,7 +557,7 @@ Inherits ISOneParameterExpression
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        myInvalid = Not (a.ExpressionType = basetype.WithBoolean)
+        myInvalid = Not (a.ExpressionType = basetype.WithNumber Or a.ExpressionType = basetype.WithFloat)
         Return "(abs(" + a.Generate(DBVersion) + "))"
     End Function
 End Class
@@ -814,7 +795,7 @@ Inherits ISOneParameterExpression
     End Sub
 
     Public Overloads Overrides Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        myInvalid = Not (a.ExpressionType = basetype.WithString)
+        myInvalid = Not (a.ExpressionType = basetype.WithNumber Or a.ExpressionType = basetype.WithFloat)
         Return "(round(" + a.Generate(DBVersion) + "," + d.ToString() + "))"
     End Function
 End Class

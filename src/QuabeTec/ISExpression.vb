@@ -91,7 +91,7 @@ Public Class ISExpression
     Public Sub New(ByVal a As Decimal)
         mytype = ExpressionType.WithFloat
         CFV = 1
-        MyConstant = a.ToString
+        MyConstant = a.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Sub
     '@begin_argument_name a
     Public Sub New(ByVal a As Date)
@@ -206,16 +206,16 @@ Public Class ISExpression
             End If
             '@begin_replace_sentence
             If mytype = ExpressionType.WithNumber Then
-                ' Accepted only if the text parses as a Double under the current culture and has
-                ' no comma, so "1,000" is rejected. The trimmed text is emitted even when invalid,
-                ' so callers must check Invalid.
-                If Double.TryParse(MyConstant, n) And MyConstant.IndexOf(",") = -1 Then
+                ' Accepted only if the text parses as a Double in the invariant culture, as SQL
+                ' writes it, and has no comma, so "1,000" is rejected. The trimmed text is emitted
+                ' even when invalid, so callers must check Invalid.
+                If Double.TryParse(MyConstant, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, n) And MyConstant.IndexOf(",") = -1 Then
                     myInvalid = False
                 End If
                 Generate = Trim(MyConstant)
             End If
             If mytype = ExpressionType.WithFloat Then
-                If Double.TryParse(MyConstant, n) And MyConstant.IndexOf(",") = -1 Then
+                If Double.TryParse(MyConstant, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, n) And MyConstant.IndexOf(",") = -1 Then
                     myInvalid = False
                 End If
                 Generate = Trim(MyConstant)

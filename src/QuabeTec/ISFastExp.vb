@@ -77,10 +77,10 @@ Namespace QuabeTec
                 End If
             End If
 
-            ' A string operand takes its ExpressionType from the other side, so the literal is
-            ' built with the same type as the field or expression it is compared with. This branch
-            ' returns, so the p2 string branch below only runs when p1 is not a string.
-            If TypeOf p1 Is String Then
+            ' A string operand takes its ExpressionType from the other side when that side is a
+            ' field or expression, so the literal is built with the same type as what it is compared
+            ' with. A string compared with a plain value goes through the conversion at the end.
+            If TypeOf p1 Is String AndAlso (TypeOf p2 Is ISExpression Or TypeOf p2 Is ISField Or TypeOf p2 Is ISViewField) Then
                 Dim e1 As ISExpression = Nothing
                 Dim e2 As ISExpression = Nothing
                 Dim s As String = CType(p1, String)
@@ -99,7 +99,7 @@ Namespace QuabeTec
                 Return New ISOperator(e1, e2, t, False)
             End If
 
-            If TypeOf p2 Is String Then
+            If TypeOf p2 Is String AndAlso (TypeOf p1 Is ISExpression Or TypeOf p1 Is ISField Or TypeOf p1 Is ISViewField) Then
                 Dim e1 As ISExpression = Nothing
                 Dim e2 As ISExpression = Nothing
                 Dim s As String = CType(p2, String)
@@ -118,7 +118,7 @@ Namespace QuabeTec
                 Return New ISOperator(e1, e2, t, False)
             End If
 
-            ' Neither operand is a string, so both go through the same conversion used by the
+            ' Plain values, strings among them, go through the same conversion used by the
             ' arithmetic builders.
             Dim ee1 As ISExpression = CheckExpressionType(p1)
             Dim ee2 As ISExpression = CheckExpressionType(p2)
@@ -256,7 +256,7 @@ Namespace QuabeTec
             If et Is Nothing Then
                 Throw New Exception("truestatement" & ErrorMessage)
             End If
-            If et Is Nothing Then
+            If ef Is Nothing Then
                 Throw New Exception("falsestatement" & ErrorMessage)
             End If
             Return New ISIIF(eb, et, ef)

@@ -44,6 +44,10 @@ Public Class ISNumber : Inherits ISField
     ''' </summary>
     Public Sub New(ByVal dummy As Integer, ByVal aISTable As ISTable, ByVal myCaptionname As String, ByVal myType As NumberType, ByVal myAllowNegative As Boolean, Optional ByVal myFieldname As String = "", Optional ByVal myDefaultInputString As String = "0", Optional ByVal myAllowNull As Boolean = False, Optional ByVal myIsPrimary As Boolean = False, Optional ByVal myAutoIncrement As Boolean = False, Optional ByVal myShortTermAutoIncrement As Boolean = False)
         MyBase.New(aISTable, myCaptionname, myAllowNull, myIsPrimary, myDefaultInputString)
+        If myFieldname <> "" Then
+            SetName(myFieldname)
+            SetAlias(myFieldname)
+        End If
 
         If myAutoIncrement = True And myAllowNull = True Then
             Throw New Exception("Auto increment is not allow to set myAllowNull to true.")

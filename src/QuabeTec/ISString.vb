@@ -44,6 +44,10 @@ Namespace QuabeTec
 
         Public Sub New(ByVal dummy As Integer, ByVal aISTable As ISTable, ByVal myCaptionname As String, Optional ByVal myFieldname As String = "", Optional ByVal myDefaultInputString As String = "", Optional ByVal myAllowNull As Boolean = False, Optional ByVal myIsPrimary As Boolean = False, Optional ByVal myAllowZeroLength As Boolean = True, Optional ByVal myAutoTrim As Boolean = True)
             MyBase.New(aISTable, myCaptionname, myAllowNull, myIsPrimary, myDefaultInputString)
+            If myFieldname <> "" Then
+                SetName(myFieldname)
+                SetAlias(myFieldname)
+            End If
             AllowZeroLength = myAllowZeroLength
             PriAutoTrim = myAutoTrim
         End Sub

@@ -66,9 +66,9 @@ Public Class ISTable
         ' table.
         priTogetherDeleteOrNot.Add(myTogetherDeleteOrNot)
 
-        CopyFromRelated = myCopyFromRelated
+        ForeignTable.CopyFromRelated = myCopyFromRelated
         ' TogetherDeleteOrNot and CopyFromRelated cannot both be true.
-        If (CopyFromRelated And myTogetherDeleteOrNot) Then
+        If (myCopyFromRelated And myTogetherDeleteOrNot) Then
             Throw New Exception("You cannot set TogetherDeleteOrNot as true when CopyFromRelated is true!")
         End If
 
@@ -596,7 +596,13 @@ Public Class ISTable
     Friend Overridable Function DeleteRecord(ByVal c As ISConnection, Optional ByVal withTransaction As Boolean = True) As ISError
         If (withTransaction) Then
             c.BeginTransaction()
-            Dim resulterror As ISError = Me.DeleteRecordWithoutTransaction(c)
+            Dim resulterror As ISError
+            Try
+                resulterror = Me.DeleteRecordWithoutTransaction(c)
+            Catch
+                c.RollBackTransaction()
+                Throw
+            End Try
             If (resulterror.Size() = 0) Then
                 c.CommitTransaction()
             Else

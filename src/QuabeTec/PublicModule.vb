@@ -584,9 +584,11 @@ Namespace QuabeTec
                 If dr1(AliasString(i)) Is DBNull.Value Then Console.WriteLine("Null compare, may casue problem")
                 If dr2(AliasString(i)) Is DBNull.Value Then Console.WriteLine("Null compare, may casue problem")
                 If CStr(dr1(AliasString(i))) > CStr(dr2(AliasString(i))) Then
-                    Return 1
+                    If Ascending Is Nothing Then Return 1
+                    If Ascending(i) Then Return 1 Else Return -1
                 ElseIf CStr(dr1(AliasString(i))) < CStr(dr2(AliasString(i))) Then
-                    Return -1
+                    If Ascending Is Nothing Then Return -1
+                    If Ascending(i) Then Return -1 Else Return 1
                 End If
             Next
             Return 0
