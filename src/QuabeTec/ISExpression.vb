@@ -66,22 +66,22 @@ Public Class ISExpression
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As Integer)
-        mytype = ExpressionType.WithNumber
-        CFV = 1
+        mytype = basetype.WithNumber
+        CFV = ConstantFieldValue.UseConstant
         MyConstant = a.ToString
     End Sub
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As Int64)
-        mytype = ExpressionType.WithNumber
-        CFV = 1
+        mytype = basetype.WithNumber
+        CFV = ConstantFieldValue.UseConstant
         MyConstant = a.ToString
     End Sub
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As String, Optional ByVal LikeIfString As Boolean = False)
-        mytype = ExpressionType.WithString
-        CFV = 1
+        mytype = basetype.WithString
+        CFV = ConstantFieldValue.UseConstant
         MyConstant = a
         MyLikeIfString = LikeIfString
     End Sub
@@ -89,14 +89,14 @@ Public Class ISExpression
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As Decimal)
-        mytype = ExpressionType.WithFloat
-        CFV = 1
+        mytype = basetype.WithFloat
+        CFV = ConstantFieldValue.UseConstant
         MyConstant = a.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Sub
     '@begin_argument_name a
     Public Sub New(ByVal a As Date)
-        mytype = ExpressionType.WithDate
-        CFV = 1
+        mytype = basetype.WithDate
+        CFV = ConstantFieldValue.UseConstant
         ' Dates are kept as text in a fixed pattern so that Generate can test them with IsDate and
         ' parse them back.
         MyConstant = a.ToString("yyyy-MM-dd HH:mm:ss", SF.GetDateCalendarFormat)
@@ -105,20 +105,20 @@ Public Class ISExpression
     Public Sub New(ByVal a As Date, ByVal bt As basetype)
         ' Lets the caller choose WithDateTime so the time part is kept in the SQL.
         mytype = bt
-        CFV = 1
+        CFV = ConstantFieldValue.UseConstant
         MyConstant = a.ToString("yyyy-MM-dd HH:mm:ss", SF.GetDateCalendarFormat)
     End Sub
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As Boolean)
-        mytype = ExpressionType.WithBoolean
-        CFV = 1
+        mytype = basetype.WithBoolean
+        CFV = ConstantFieldValue.UseConstant
         MyConstant = a.ToString
     End Sub
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As String, ByVal inputtype As basetype, Optional ByVal LikeIfString As Boolean = False)
-        CFV = 1
+        CFV = ConstantFieldValue.UseConstant
         mytype = inputtype
         MyConstant = a
         MyLikeIfString = LikeIfString
@@ -130,43 +130,43 @@ Public Class ISExpression
         If (inputtype <> basetype.WithString) And (LikeIfString) Then
             Throw New System.Exception("You cannot set LikeIfString to true inputtype is WithString!")
         End If
-        CFV = 1
+        CFV = ConstantFieldValue.UseConstant
         MyLikeIfString = LikeIfString
     End Sub
 
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As ISField)
-        CFV = 2
+        CFV = ConstantFieldValue.UseConstantDefaultValue
         MyField = a
         ' A field derived from ISString, including ISEnumString, becomes a string operand. A field
         ' matching none of these checks keeps mytype at its default.
         If TypeOf (MyField) Is ISString Then
-            mytype = ExpressionType.WithString
+            mytype = basetype.WithString
         End If
         If TypeOf (MyField) Is ISNumber Then
             ' Integer and long fields become WithNumber. Any other ISNumber becomes WithFloat.
             If CType(MyField, ISNumber).PriType = NumberType.IntegerNumber Or CType(MyField, ISNumber).PriType = NumberType.LongNumber Then
-                mytype = ExpressionType.WithNumber
+                mytype = basetype.WithNumber
             Else
-                mytype = ExpressionType.WithFloat
+                mytype = basetype.WithFloat
             End If
         End If
         If TypeOf (MyField) Is ISDateTime Then
             If CType(MyField, ISDateTime).IncludeTime Then
-                mytype = ExpressionType.WithDateTime
+                mytype = basetype.WithDateTime
             Else
-                mytype = ExpressionType.WithDate
+                mytype = basetype.WithDate
             End If
         End If
         If TypeOf (MyField) Is ISBoolean Then
-            mytype = ExpressionType.WithBoolean
+            mytype = basetype.WithBoolean
         End If
     End Sub
     '@begin_replace_sentence
     '@begin_argument_name a
     Public Sub New(ByVal a As ISViewField)
-        CFV = 3
+        CFV = ConstantFieldValue.UseViewField
         MyViewField = a
         ' A view field carries its own type, so no mapping is done here.
         mytype = a.mytype
@@ -174,15 +174,14 @@ Public Class ISExpression
     '@begin_replace_sentence
     '@begin_argument_name DBVersion
     Public Overridable Function Generate(ByVal DBVersion As DatabaseVersion) As String
-        Dim d1 As Date
         Dim n As Double
         Generate = Nothing
         ' Starts out invalid. Each constant branch clears the flag only when the text passes its
         ' check.
         myInvalid = True
-        If CFV = 1 Then
+        If CFV = ConstantFieldValue.UseConstant Then
             '@begin_replace_sentence
-            If mytype = ExpressionType.WithDate Then
+            If mytype = basetype.WithDate Then
                 If IsDate(MyConstant) Then
                     myInvalid = False
                     If DBVersion.GetDatabasetype() = DatabaseName.MySql Then
@@ -194,7 +193,7 @@ Public Class ISExpression
                     End If
                 End If
             End If
-            If mytype = ExpressionType.WithDateTime Then
+            If mytype = basetype.WithDateTime Then
                 If IsDate(MyConstant) Then
                     myInvalid = False
                     If DBVersion.GetDatabasetype() = DatabaseName.MySql Then
@@ -205,7 +204,7 @@ Public Class ISExpression
                 End If
             End If
             '@begin_replace_sentence
-            If mytype = ExpressionType.WithNumber Then
+            If mytype = basetype.WithNumber Then
                 ' Accepted only if the text parses as a Double in the invariant culture, as SQL
                 ' writes it, and has no comma, so "1,000" is rejected. The trimmed text is emitted
                 ' even when invalid, so callers must check Invalid.
@@ -214,13 +213,13 @@ Public Class ISExpression
                 End If
                 Generate = Trim(MyConstant)
             End If
-            If mytype = ExpressionType.WithFloat Then
+            If mytype = basetype.WithFloat Then
                 If Double.TryParse(MyConstant, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, n) And MyConstant.IndexOf(",") = -1 Then
                     myInvalid = False
                 End If
                 Generate = Trim(MyConstant)
             End If
-            If mytype = ExpressionType.WithString Then
+            If mytype = basetype.WithString Then
                 myInvalid = False
                 ' Quotes are doubled for both databases; O'Brien becomes 'O''Brien'. A Nothing
                 ' constant concatenates to ''.
@@ -241,7 +240,7 @@ Public Class ISExpression
                     Generate = "'" & quoted & "'"
                 End If
             End If
-            If mytype = ExpressionType.WithBoolean Then
+            If mytype = basetype.WithBoolean Then
                 ' Accepted after trimming, case-insensitively: 0, 1, true or false.
                 If (Trim(LCase(MyConstant)) = "0") Or (Trim(LCase(MyConstant)) = "1") Or (Trim(LCase(MyConstant)) = "true") Or (Trim(LCase(MyConstant)) = "false") Then
                     myInvalid = False
@@ -269,12 +268,12 @@ Public Class ISExpression
                 End Select
             End If
         End If
-        If CFV = 2 Then
+        If CFV = ConstantFieldValue.UseConstantDefaultValue Then
             myInvalid = False
             ' Emitted as Alias.Name with no quoting.
             Generate = MyField.ParentTable.Alias & "." & MyField.Name
         End If
-        If CFV = 3 Then
+        If CFV = ConstantFieldValue.UseViewField Then
             myInvalid = False
             Generate = Me.MyViewField.ParentView.Alias & "." & Me.MyViewField.name
         End If
@@ -285,14 +284,14 @@ Public Class ISExpression
     ''' </summary>
     Public Overridable Function ConstructFieldList() As ISFieldArray
         Dim ControlFieldList As New ISFieldArray()
-        If CFV = 2 Then
+        If CFV = ConstantFieldValue.UseConstantDefaultValue Then
             ControlFieldList.Add(MyField)
         End If
         Return ControlFieldList
     End Function
     Public Overridable Function ConstructViewFieldList() As ISViewFieldArray
         Dim ControlViewFieldList As New ISViewFieldArray()
-        If CFV = 3 Then
+        If CFV = ConstantFieldValue.UseViewField Then
             ControlViewFieldList.Add(MyViewField)
         End If
         Return ControlViewFieldList
@@ -300,9 +299,7 @@ Public Class ISExpression
     '@begin_replace_sentence
     Public Function CompareType(ByVal Control As ISExpression) As Boolean
         ' Returns True for every pair, so the check in ISTwoParameterExpression never rejects.
-        Dim Result As Boolean
-        Result = True
-        Return Result
+        Return True
     End Function
 #End Region
 End Class
