@@ -51,7 +51,7 @@ Public Class ISConnection
             Optional ByVal GroupbyStatement As ISExpressionArray = Nothing, _
             Optional ByVal IsDistinct As Boolean = False) As DataTable
         Dim i As Integer
-        Dim phither As Boolean = False
+        Dim Found As Boolean = False
         Dim IsQueryByTable As Boolean
         Dim t As ISTable
         Dim v As ISView
@@ -61,17 +61,17 @@ Public Class ISConnection
             If f1.Size > 0 Then
                 t = f1.elements(1).FindTopMostParent
                 IsQueryByTable = True
-                phither = True
+                Found = True
                 Exit For
             End If
             If fv1.Size > 0 Then
                 v = fv1.elements(1).ParentView
                 IsQueryByTable = False
-                phither = True
+                Found = True
                 Exit For
             End If
         Next
-        If phither = False Then
+        If Found = False Then
             Throw New Exception("you must input at least one select that include an ISField or an ISViewField!")
         End If
         If IsQueryByTable Then
@@ -274,15 +274,11 @@ Public Class ISConnection
 
     Friend Sub GetField(ByVal f As ISTable, Optional ByVal NotGetfa As ISFieldArray = Nothing)
         Dim i As Integer
-        Dim j As Integer
         Dim b As Boolean
         Dim g As Integer
-        Dim m As Integer
-        Dim t2 As String
         Dim dt As DataTable
         Dim c As Integer
         Dim s As String
-        Dim co As Integer
         Dim c2 As ISConcatAnd
 
         c = 0
@@ -332,7 +328,6 @@ Public Class ISConnection
         Dim fs As String
         Dim ts As String
         Dim ws As String
-        Dim f As ISField
         Dim t1 As String
         Dim t2 As String
         Dim t3 As String
@@ -396,7 +391,6 @@ line1:
         Dim fs As String
         Dim ts As String
         Dim ws As String
-        Dim f As ISField
         Dim t1, t2 As String
         Dim t3, t4 As String
         dt = Query(t, WhereStatement)
@@ -562,7 +556,6 @@ line1:
         Dim HasAutoIncre As Boolean
         Dim f As ISField
 
-        Dim NoLastID As String
         Dim SelectFields As String
 
         SelectFields = ""
@@ -632,7 +625,7 @@ line1:
 
     Public Sub CreateTable(ByVal t As ISTable)
         Dim Sentence As String
-        Dim SubSentence, SubSentence1, SubSentence2 As String
+        Dim SubSentence1, SubSentence2 As String
         SubSentence2 = ""
 
         Dim i As Integer

@@ -98,13 +98,13 @@ Public Class ISTable
         ' A field shared by several foreign tables is listed in ForeignFields once, compared by
         ' reference.
         For i = 0 To myForeignFields.GetLength(0) - 1
-            Dim bb As Boolean = True
+            Dim NotListed As Boolean = True
             For j = 1 To ForeignFields.Size()
                 If ForeignFields.elements(j) Is myForeignFields(i) Then
-                    bb = False
+                    NotListed = False
                 End If
             Next
-            If (bb) Then ForeignFields.Add(myForeignFields(i))
+            If (NotListed) Then ForeignFields.Add(myForeignFields(i))
         Next
     End Sub
     ''' <summary>
@@ -243,13 +243,13 @@ Public Class ISTable
             If (myNotForeignFields Is Nothing) Then
                 Dim tmp As New ISFieldArray
                 For i As Integer = 1 To myFields.Size()
-                    Dim jj As Boolean = True
+                    Dim NotForeign As Boolean = True
                     For j As Integer = 1 To Me.ForeignFields.Size()
                         If (Me.ForeignFields.elements(j) Is myFields.elements(i)) Then
-                            jj = False
+                            NotForeign = False
                         End If
                     Next
-                    If (jj) Then tmp.Add(myFields.elements(i))
+                    If (NotForeign) Then tmp.Add(myFields.elements(i))
                 Next
                 myNotForeignFields = tmp
                 Return myNotForeignFields
@@ -268,18 +268,18 @@ Public Class ISTable
             If (myPureFields Is Nothing) Then
                 Dim tmp As New ISFieldArray
                 For i As Integer = 1 To myFields.Size()
-                    Dim ib As Boolean = True
+                    Dim IsPure As Boolean = True
                     For j As Integer = 1 To Me.ForeignFields.Size()
                         If (Me.ForeignFields.elements(j) Is myFields.elements(i)) Then
-                            ib = False
+                            IsPure = False
                         End If
                     Next
                     For j As Integer = 1 To Me.PrimaryFields.Size()
                         If (Me.PrimaryFields.elements(j) Is myFields.elements(i)) Then
-                            ib = False
+                            IsPure = False
                         End If
                     Next
-                    If (ib) Then tmp.Add(myFields.elements(i))
+                    If (IsPure) Then tmp.Add(myFields.elements(i))
                 Next
                 myPureFields = tmp
                 Return myPureFields
@@ -296,13 +296,13 @@ Public Class ISTable
             If (myNotPrimaryFields Is Nothing) Then
                 Dim tmp As New ISFieldArray
                 For i As Integer = 1 To Me.myFields.Size()
-                    Dim ib As Boolean = False
+                    Dim IsPrimary As Boolean = False
                     For j As Integer = 1 To Me.PrimaryFields.Size()
                         If (Me.PrimaryFields.elements(j) Is myFields.elements(i)) Then
-                            ib = True
+                            IsPrimary = True
                         End If
                     Next
-                    If (Not ib) Then
+                    If (Not IsPrimary) Then
                         tmp.Add(myFields.elements(i))
                     End If
                 Next
@@ -451,7 +451,6 @@ Public Class ISTable
         End If
         Dim StringFieldParent As String
         Dim StringFieldParent2 As String
-        Dim StringFieldAlias As String
         For i As Integer = 1 To AllFields.Size()
             ' Every field needs a name by now.
             If (AllFields.elements(i).Name = "") Then
@@ -569,7 +568,7 @@ Public Class ISTable
         TotalError.Concatenate(VerifyTable(True, c))
 
         If ((TotalError.Size() = 0) AndAlso (c.PrimaryKeyExistWithoutAutoIncrement(Me))) Then
-            Dim i, j As Integer
+            Dim i As Integer
             Dim ErrorString As String = ""
             For i = 1 To Me.PrimaryFields.Size()
                 ErrorString = ErrorString & "," & Me.PrimaryFields.elements(i).Caption
@@ -978,13 +977,13 @@ Public Class ISTable
         Dim TotalError As New ISError
         If (VerifyFields IsNot Nothing) Then
             For i = 1 To VerifyFields.Size()
-                Dim iii As Boolean = True
+                Dim NotOwnField As Boolean = True
                 For j As Integer = 1 To myFields.Size()
                     If (VerifyFields.elements(i) Is myFields.elements(j)) Then
-                        iii = False
+                        NotOwnField = False
                     End If
                 Next
-                If (iii) Then
+                If (NotOwnField) Then
                     Throw New System.Exception("The fields should be child of the table that you want to update!")
                 End If
             Next

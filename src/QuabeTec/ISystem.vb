@@ -23,13 +23,13 @@ Public Class ISystem
     Public Function CreateTable(ByVal c As ISConnection, Optional ByVal SampleRecord As Boolean = True) As ISError
         Dim i As Integer
         Dim TrueA As New ISTableArray
-        Dim A1 As New ISError
+        Dim TotalError As New ISError
         For i = 1 To Me.myTables.Size
             Try
                 c.CreateTable(myTables.elements(i))
                 TrueA.Add(Me.myTables.elements(i))
             Catch ex As Exception
-                A1.Add(ex.ToString, ErrorType.Unknown)
+                TotalError.Add(ex.ToString, ErrorType.Unknown)
             End Try
         Next
 
@@ -41,26 +41,26 @@ Public Class ISystem
         End If
 
         RaiseEvent AfterCreateTable(c)
-        Return A1
+        Return TotalError
     End Function
 
     Public Function DropTable(ByVal c As ISConnection) As ISError
         Dim i As Integer
         Dim TrueA As New ISTableArray
-        Dim A1 As New ISError
+        Dim TotalError As New ISError
         For i = 1 To Me.myTables.Size
             Try
                 ' The table name is joined straight into the statement. A failed drop is recorded,
                 ' and the remaining tables are still tried.
                 c.Execute("drop table " + Me.myTables.elements(i).Name, False, True)
             Catch ex As Exception
-                A1.Add(ex.ToString, ErrorType.Unknown)
+                TotalError.Add(ex.ToString, ErrorType.Unknown)
             End Try
         Next
 
         For i = 1 To TrueA.Size
         Next
-        Return A1
+        Return TotalError
     End Function
 
 

@@ -16,9 +16,7 @@ Namespace QuabeTec
         ''' The factor is approximate: 2.54 cm gives 0.999998, not exactly 1.
         ''' </summary>
         Public Function CmToInch(ByVal a As Decimal) As Decimal
-            Dim b As Decimal
-            b = a * 0.3937
-            Return b
+            Return a * 0.3937
         End Function
         ''' <summary>
         ''' True only when b is a strict ancestor of a; a type is not its own parent. theTypeof also
@@ -73,20 +71,20 @@ Namespace QuabeTec
         End Function
         ''' <summary>
         ''' Matches by object identity against the table's own Fields only, so fields of related
-        ''' tables fail here, unlike the AllFields check used by Analyse. HasExist stays True when
+        ''' tables fail here, unlike the AllFields check used by Analyse. NotExist stays True when
         ''' no match is found, which throws.
         ''' </summary>
         Public Sub CheckFieldsExistInTableFields(ByVal a As ISTable, ByVal f As ISFieldArray)
             Dim i As Integer, j As Integer
-            Dim HasExist As Boolean
+            Dim NotExist As Boolean
             For i = 1 To f.Size
-                HasExist = True
+                NotExist = True
                 For j = 1 To a.Fields.Size
                     If f.elements(i) Is a.Fields(j) Then
-                        HasExist = False
+                        NotExist = False
                     End If
                 Next
-                If HasExist = True Then
+                If NotExist = True Then
                     Throw New Exception("You have input the fields that is not fields of the table!!")
                 End If
             Next
@@ -188,16 +186,16 @@ Namespace QuabeTec
         ''' </summary>
         Private Sub PriCheckFieldsExistInTable(ByVal a As ISTable, ByVal f As ISFieldArray)
             Dim i As Integer, j As Integer
-            Dim HasExist As Boolean
+            Dim NotExist As Boolean
             For i = 1 To f.Size
-                HasExist = True
+                NotExist = True
                 For j = 1 To a.AllFields.Size
                     If f.elements(i) Is a.AllFields.elements(j) Then
-                        HasExist = False
+                        NotExist = False
                         SetTraverseSelfToParent(f.elements(i).ParentTable)
                     End If
                 Next
-                If HasExist = True Then
+                If NotExist = True Then
                     Throw New Exception("You have input the fields that is not the child of the table or the table related to it")
                 End If
             Next
@@ -671,26 +669,26 @@ Namespace QuabeTec
         ''' Sorts rows aLoIdx..aHiIdx inclusive in place, and both bounds must be valid indexes. The
         ''' scans stop on rows equal to the pivot values, which bounds them without an index check.
         ''' </summary>
-        Public Sub QuickSortDT(ByVal awIntArr As DataRowCollection, ByVal aLoIdx As Integer, ByVal aHiIdx As Integer, ByVal Astr As String(), ByVal Ascending As Boolean())
+        Public Sub QuickSortDT(ByVal rows As DataRowCollection, ByVal aLoIdx As Integer, ByVal aHiIdx As Integer, ByVal Astr As String(), ByVal Ascending As Boolean())
             Dim lo = aLoIdx, hi = aHiIdx
             ' The pivot is copied out as values first. Swap rewrites row contents in place, so
             ' comparing against the pivot row itself would see its values change partway through
             ' the partition.
-            Dim MidValue As Object() = PivotValue(awIntArr((lo + hi) \ 2), Astr)
+            Dim MidValue As Object() = PivotValue(rows((lo + hi) \ 2), Astr)
 
             Do While (lo <= hi)
                 ' Search until elements are found that are in the wrong half
-                Do While (DataRowCompare(awIntArr(lo), Astr, MidValue, Ascending) = -1)
+                Do While (DataRowCompare(rows(lo), Astr, MidValue, Ascending) = -1)
                     lo = lo + 1
                 Loop
 
-                Do While (DataRowCompare(awIntArr(hi), Astr, MidValue, Ascending) = 1)
+                Do While (DataRowCompare(rows(hi), Astr, MidValue, Ascending) = 1)
                     hi = hi - 1
                 Loop
 
                 ' Swap the elements
                 If (lo <= hi) Then
-                    Swap(awIntArr, lo, hi)
+                    Swap(rows, lo, hi)
                     lo = lo + 1
                     hi = hi - 1
                 End If
@@ -698,21 +696,21 @@ Namespace QuabeTec
 
             ' Do the right part
             If (lo < aHiIdx) Then
-                QuickSortDT(awIntArr, lo, aHiIdx, Astr, Ascending)
+                QuickSortDT(rows, lo, aHiIdx, Astr, Ascending)
             End If
 
             ' Do the left part
             If (hi > aLoIdx) Then
-                QuickSortDT(awIntArr, aLoIdx, hi, Astr, Ascending)
+                QuickSortDT(rows, aLoIdx, hi, Astr, Ascending)
             End If
         End Sub
-        Public Sub Swap(ByVal dt As String(), ByVal left As Integer, ByVal right As Integer)
-            Dim g As String = dt(left)
-            dt(left) = dt(right)
-            dt(right) = g
+        Public Sub Swap(ByVal strs As String(), ByVal left As Integer, ByVal right As Integer)
+            Dim g As String = strs(left)
+            strs(left) = strs(right)
+            strs(right) = g
         End Sub
-        Public Sub QuickSort(ByVal dt As String(), Optional ByVal Ascending As Boolean() = Nothing)
-            If dt.Length = 0 Then Exit Sub
+        Public Sub QuickSort(ByVal strs As String(), Optional ByVal Ascending As Boolean() = Nothing)
+            If strs.Length = 0 Then Exit Sub
             ' Only Ascending(0) is ever read, because StringCompare never assigns its index i and
             ' it stays 0. The default is a single True flag.
             If Ascending Is Nothing Then
@@ -721,28 +719,28 @@ Namespace QuabeTec
                     Ascending(b) = True
                 Next
             End If
-            QuickSort(dt, 0, dt.Length - 1, Ascending)
+            QuickSort(strs, 0, strs.Length - 1, Ascending)
         End Sub
         ''' <summary>
-        ''' String version of the partition sort above; sorts awIntArr(aLoIdx..aHiIdx) in place.
+        ''' String version of the partition sort above; sorts strs(aLoIdx..aHiIdx) in place.
         ''' </summary>
-        Public Sub QuickSort(ByVal awIntArr As String(), ByVal aLoIdx As Integer, ByVal aHiIdx As Integer, ByVal Ascending As Boolean())
+        Public Sub QuickSort(ByVal strs As String(), ByVal aLoIdx As Integer, ByVal aHiIdx As Integer, ByVal Ascending As Boolean())
             Dim lo = aLoIdx, hi = aHiIdx
-            Dim MidValue As String = awIntArr((lo + hi) \ 2)
+            Dim MidValue As String = strs((lo + hi) \ 2)
 
             Do While (lo <= hi)
                 ' Search until elements are found that are in the wrong half
-                Do While (StringCompare(awIntArr(lo), MidValue, Ascending) = -1)
+                Do While (StringCompare(strs(lo), MidValue, Ascending) = -1)
                     lo = lo + 1
                 Loop
 
-                Do While (StringCompare(awIntArr(hi), MidValue, Ascending) = 1)
+                Do While (StringCompare(strs(hi), MidValue, Ascending) = 1)
                     hi = hi - 1
                 Loop
 
                 ' Swap the elements
                 If (lo <= hi) Then
-                    Swap(awIntArr, lo, hi)
+                    Swap(strs, lo, hi)
                     lo = lo + 1
                     hi = hi - 1
                 End If
@@ -750,12 +748,12 @@ Namespace QuabeTec
 
             ' Do the right part
             If (lo < aHiIdx) Then
-                QuickSort(awIntArr, lo, aHiIdx, Ascending)
+                QuickSort(strs, lo, aHiIdx, Ascending)
             End If
 
             ' Do the left part
             If (hi > aLoIdx) Then
-                QuickSort(awIntArr, aLoIdx, hi, Ascending)
+                QuickSort(strs, aLoIdx, hi, Ascending)
             End If
         End Sub
         ''' <summary>
