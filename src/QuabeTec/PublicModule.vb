@@ -137,7 +137,6 @@ Namespace QuabeTec
                                     ByVal IsDistinct As Boolean) As String
             Dim SelectPart As String, TablePart As String, GroupPart As String, WherePart As String, OrderPart As String
             Dim Result As String
-            Dim dt As New DataTable
             QueryStringReturnString(DBVersion, SelectPart, TablePart, WherePart, OrderPart, GroupPart, t, SelectStatement, WhereStatement, OrderStatement, GroupbyStatement)
             ' Each part arrives with a trailing comma, which is cut only when there is text.
             If Len(SelectPart) > 0 Then
@@ -248,7 +247,7 @@ Namespace QuabeTec
             Dim name As String, i As Integer, j As Integer
             Dim SplitString As String
             Dim Temp As String
-            Dim tempSelectPart As String = Nothing, tempWherePart As String = Nothing, temptempGroupPart As String = Nothing
+            Dim tempSelectPart As String = Nothing, tempWherePart As String = Nothing, tempGroupPart As String = Nothing
 
             If DBVersion.GetDatabasetype = DatabaseName.MySql Then
                 SplitString = "'"
@@ -296,9 +295,9 @@ Namespace QuabeTec
                     ' The child's own joins are left joins only when its link here allows null.
                     ' ShouldLeftJoin itself is not passed further than one level.
                     If a.ForeignTable(i).AllowForeignNull = True Then
-                        TraverseQuery(DBVersion, a.ForeignTable.elements(i), tempSelectPart, JoinPart, temptempGroupPart, tempWherePart, False, True)
+                        TraverseQuery(DBVersion, a.ForeignTable.elements(i), tempSelectPart, JoinPart, tempGroupPart, tempWherePart, False, True)
                     Else
-                        TraverseQuery(DBVersion, a.ForeignTable.elements(i), tempSelectPart, JoinPart, temptempGroupPart, tempWherePart, False, False)
+                        TraverseQuery(DBVersion, a.ForeignTable.elements(i), tempSelectPart, JoinPart, tempGroupPart, tempWherePart, False, False)
                     End If
                 End If
             Next
@@ -321,7 +320,6 @@ Namespace QuabeTec
                                     Optional ByVal GroupbyStatement As ISExpressionArray = Nothing)
 
             Dim i, a As Integer
-            Dim dt As New DataTable
             If SelectStatement Is Nothing Then
                 Throw New Exception("SelectStatement cannot nothing")
             End If
