@@ -20,15 +20,15 @@ Inherits MessageWriter
         Me.Write(Me.GetExpressionID(e))
         If e.GetType Is GetType(ISExpression) Then
             Me.Write(e.getCFV)
-            If e.getCFV = 1 Then
+            If e.getCFV = ConstantFieldValue.UseConstant Then
                 Me.Write(CInt(e.ExpressionType))
                 Me.Write(e.getConstant)
                 Me.Write(e.getLikeIfString)
             End If
-            If e.getCFV = 2 Then
+            If e.getCFV = ConstantFieldValue.UseConstantDefaultValue Then
                 Me.Write(e.getField)
             End If
-            If e.getCFV = 3 Then
+            If e.getCFV = ConstantFieldValue.UseViewField Then
                 Throw New Exception("Not Support this type")
             End If
         End If
@@ -152,18 +152,18 @@ Public Class MessageReaderIS
         Dim input() As Object
 
         If t Is GetType(ISExpression) Then
-            Dim ss As Integer = Me.ReadInt32
-            If ss = 1 Then
+            Dim cfv As Integer = Me.ReadInt32
+            If cfv = ConstantFieldValue.UseConstant Then
                 Dim c As basetype = Me.ReadInt32
                 Dim ct As String = Me.ReadString
                 Dim l As Boolean = Me.ReadBoolean
                 input = New Object() {ct, c, l}
             End If
-            If ss = 2 Then
+            If cfv = ConstantFieldValue.UseConstantDefaultValue Then
                 Dim c As ISField = Me.ReadISField
                 input = New Object() {c}
             End If
-            If ss = 3 Then
+            If cfv = ConstantFieldValue.UseViewField Then
                 Throw New Exception("Not Support this type")
             End If
             Return t.InvokeMember("Constructor", Reflection.BindingFlags.CreateInstance, Nothing, Nothing, input)
@@ -218,7 +218,6 @@ Public Class MessageReaderIS
             Dim n As Integer = Me.ReadInt32
             If n < 0 Then Throw New Exception("invalid set size")
             Dim s0 As New List(Of String)
-            Dim cunt As New ISConcatAnd
 
             For i = 0 To n - 1
                 s0.Add(Me.ReadString)
