@@ -81,8 +81,6 @@ Public Class AccountStatusRecord
     ''' Equity minus ValidMargin always equals MarginRequired.
     ''' </summary>
     Public Function Equity(ByVal IsHistorical As Boolean) As Decimal
-        Dim a As Decimal
-        a = Balance(IsHistorical) + Floating
-        Return a
+        Return Balance(IsHistorical) + Floating
     End Function
 End Class

@@ -26,8 +26,7 @@ Public Class PeriodTypeField
             EnumIntegerValue = value
         End Set
         Get
-            Dim a As PeriodType = EnumIntegerValue
-            Return a
+            Return CType(EnumIntegerValue, PeriodType)
         End Get
     End Property
     ''' <summary>

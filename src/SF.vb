@@ -17,8 +17,7 @@ Public Module SF
     Public ReconnectSecond As Integer = 15
     Public VIPUserName() As String = {}
     Public Function DataTableToReadonlyView(ByVal dt As Silverlight.DataTable) As Silverlight.DataView
-        Dim dv As New Silverlight.DataView(dt)
-        Return dv
+        Return New Silverlight.DataView(dt)
     End Function
     Public Class CalculatePerformance
         ''' <summary>
@@ -36,7 +35,7 @@ Public Module SF
         Public Sub PrintResult()
             Console.WriteLine(s(1))
             For i = 2 To count
-                Console.WriteLine(Format((t(i) - t(i - 1)) / 10000000, "000.00"))
+                Console.WriteLine(Format((t(i) - t(i - 1)) / TimeSpan.TicksPerSecond, "000.00"))
                 Console.WriteLine(s(i))
             Next
             ' Slot 1 stays the header and starting point for the next print, and new marks
@@ -228,7 +227,6 @@ Public Module SF
     End Function
     Public Function DebugDataTable(ByVal dt As Silverlight.DataTable) As String
         Dim EnterString As String = vbCr
-        Dim i As Integer
         Dim j As Integer
         Dim s As String
         Dim o As String = ""
