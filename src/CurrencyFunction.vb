@@ -130,8 +130,7 @@ Public Class CurrencyFunction
     End Function
 #Region "Get Price"
     Public Function GetPriceForSource(ByVal cur As String) As Decimal
-        ' A timeout of -1 waits without limit for the reader lock.
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             ' An unknown product name yields -1 from GetProductIndex, so the row lookup throws
             ' instead of returning a price.
@@ -141,7 +140,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetPriceForSource(ByVal cur As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(PriceAlias)
         Finally
@@ -149,7 +148,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetPriceForLastDeal(ByVal cur As String) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.LastDealPrice.Alias)
         Finally
@@ -157,7 +156,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetPriceForLastDeal(ByVal cur As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.LastDealPrice.Alias)
         Finally
@@ -165,7 +164,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetPriceForCalculate(ByVal cur As String) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.CalculatePrice.Alias)
         Finally
@@ -173,7 +172,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetPriceForCalculate(ByVal cur As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.CalculatePrice.Alias)
         Finally
@@ -182,7 +181,7 @@ Public Class CurrencyFunction
     End Function
 
     Public Function GetCrossProduct(ByVal cur As String) As String
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.CrossProduct.Alias)
         Finally
@@ -190,7 +189,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetCrossProduct(ByVal cur As Integer) As String
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.CrossProduct.Alias)
         Finally
@@ -198,7 +197,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Friend Function GetPriceForMaxLimitOrderPrice(ByVal cur As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(MaxLimitOrderPrice)
         Finally
@@ -206,7 +205,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Friend Function GetPriceForMinLimitOrderPrice(ByVal cur As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(MinLimitOrderPrice)
         Finally
@@ -221,7 +220,7 @@ Public Class CurrencyFunction
     ''' crossed one.
     ''' </summary>
     Public Function GetLotPrice(ByVal cur As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             If dt.Rows(cur)(FXSO.Product.CrossProduct.Alias) = "" Then
                 If dt.Rows(cur)(FXSO.Product.Isdirect.Alias) Then
@@ -241,7 +240,7 @@ Public Class CurrencyFunction
     ''' price.
     ''' </summary>
     Public Function GetLotEndPrice(ByVal i As Integer, ByVal AssisstPrice As Decimal) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             If dt.Rows(i)(FXSO.Product.CrossProduct.Alias) = "" Then
                 If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
@@ -258,7 +257,7 @@ Public Class CurrencyFunction
     End Function
 #End Region
     Public Function GetHighPrice(ByVal j As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(j)(FXSO.Product.DayHighPrice.Alias)
         Finally
@@ -266,7 +265,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetLowPrice(ByVal j As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(j)(FXSO.Product.DayLowPrice.Alias)
         Finally
@@ -300,9 +299,9 @@ Public Class CurrencyFunction
     ''' here in the same order used by CalculatePrice.
     ''' </summary>
     Public Function GetMarketPrice(ByVal j As Integer, ByVal PS As DataTable) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
-        PriceRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return AddMarkupPrice(dt.Rows(j)(PriceAlias), j, PS)
         Finally
@@ -352,10 +351,10 @@ Public Class CurrencyFunction
     ''' split between buy and sell.
     ''' </summary>
     Friend Function CalculatePrice(ByVal j As Integer, ByVal price As Decimal, ByVal buyorsell As Boolean, ByVal PS As DataTable) As Decimal
-        SystemSettingRWL.AcquireReaderLock(-1)
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
-        PriceRWL.AcquireReaderLock(-1)
+        SystemSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
 
             Dim NowSpecialCaseGroupSettingDT As DataTable = Nothing
@@ -388,9 +387,9 @@ Public Class CurrencyFunction
     ''' 1.2348.
     ''' </summary>
     Public Function AddMarkupPrice(ByVal sp As Decimal, ByVal j As Integer, ByVal PS As DataTable) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
-        PriceRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
 
             Dim SpeicalCaseGroupMarkup As Integer = 0
@@ -431,10 +430,10 @@ Public Class CurrencyFunction
     ''' CalculatePrice.
     ''' </summary>
     Public Function GetBuySellPrice(ByVal j As Integer, ByVal buyorsell As Boolean, ByVal PS As DataTable) As Decimal
-        SystemSettingRWL.AcquireReaderLock(-1)
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
-        PriceRWL.AcquireReaderLock(-1)
+        SystemSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return CalculatePrice(j, GetMarketPrice(j, PS), buyorsell, PS)
         Finally
@@ -450,9 +449,9 @@ Public Class CurrencyFunction
     ''' client-mode instance, because GetGroup() is called.
     ''' </summary>
     Public Function GetBuySellHighLowPrice(ByVal j As Integer, ByVal buyorsell As Boolean, ByVal HighLow As Boolean) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
-        PriceRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup()
             If HighLow Then
@@ -470,9 +469,9 @@ Public Class CurrencyFunction
     ''' Same as above, except that the group is chosen by name through GetGroup(PN).
     ''' </summary>
     Public Function GetBuySellHighLowPrice(ByVal j As Integer, ByVal buyorsell As Boolean, ByVal HighLow As Boolean, ByVal PN As String) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
-        PriceRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(PN)
             If HighLow Then
@@ -575,7 +574,7 @@ Public Class CurrencyFunction
     ''' by 10 ^ Digit.
     ''' </summary>
     Public Function DigitNum(ByVal cur As Integer) As Integer
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.Digit.Alias)
         Finally
@@ -588,7 +587,7 @@ Public Class CurrencyFunction
     ''' at a price of 1.25 gives 0.8 * 10 = 8.
     ''' </summary>
     Friend Function GetLotValue(ByVal i As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PriceRate As Decimal
             ' An empty CrossProduct means the product converts by itself. A non-empty one
@@ -614,7 +613,7 @@ Public Class CurrencyFunction
     ''' DivideByZeroException.
     ''' </summary>
     Public Function GetLotValueSpecial(ByVal i As Integer, ByVal AssisstPrice As Decimal) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PriceRate As Decimal
             If dt.Rows(i)(FXSO.Product.CrossProduct.Alias) = "" Then
@@ -637,7 +636,7 @@ Public Class CurrencyFunction
     ''' or as its reciprocal otherwise.
     ''' </summary>
     Friend Function GetRate(ByVal i As Integer) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
                 Return dt.Rows(i)(FXSO.Product.LastDatePrice.Alias)
@@ -652,7 +651,7 @@ Public Class CurrencyFunction
     ''' Same rule as GetRate, with the price supplied by the caller instead of LastDatePrice.
     ''' </summary>
     Friend Function GetRate(ByVal i As Integer, ByVal CrossPrice As Decimal) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             If dt.Rows(i)(FXSO.Product.Isdirect.Alias) Then
                 Return CrossPrice
@@ -668,8 +667,8 @@ Public Class CurrencyFunction
     ''' 360-day basis: BasePrice / 360 * ContractSize / 100 gives the amount for one lot.
     ''' </summary>
     Public Function GetInterest(ByVal i As Integer, ByVal buyorsell As Boolean, ByVal price As Decimal, ByVal LotsPrice As Decimal, ByVal lots As Decimal, ByVal idt As DataTable) As Decimal
-        InterestGroupRWL.AcquireReaderLock(-1)
-        PriceRWL.AcquireReaderLock(-1)
+        InterestGroupRWL.AcquireReaderLock(Timeout.Infinite)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim BasePrice As Decimal
             Dim CurrentInterest As Decimal
@@ -729,7 +728,7 @@ Public Class CurrencyFunction
     ''' callers that index dt with it then throw.
     ''' </summary>
     Public Function GetProductIndex(ByVal cur As String) As Integer
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             For di As Integer = 0 To dt.Rows.Count - 1
                 If dt.Rows(di)(FXSO.Product.ProductName.Alias) = cur Then Return di
@@ -806,7 +805,7 @@ Public Class CurrencyFunction
         Return UserProductSettingDT
     End Function
     Public Function GetGroup(ByVal UserGroup As String) As DataTable
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             ' An empty name means the instance's own group.
             If UserGroup = "" Then Return GetGroup()
@@ -830,7 +829,7 @@ Public Class CurrencyFunction
     End Function
 #End Region
     Public Function GetGroupTimeout(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.TimeOut.Alias)
@@ -839,7 +838,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Private Function GetGroupAutoAcceptDealLots(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AutoAcceptDealLots.Alias)
@@ -848,7 +847,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupAllowOneDayLimitOrder(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Boolean
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowOneDayLimitOrder.Alias)
@@ -857,7 +856,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupAllowOneWeekLimitOrder(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Boolean
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowOneWeekLimitOrder.Alias)
@@ -866,7 +865,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupAllowLimitOrder(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Boolean
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowLimitOrder.Alias)
@@ -875,7 +874,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupAllowAdvancedLimitOrder(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Boolean
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowAdvancedLimitOrder.Alias)
@@ -884,7 +883,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupAllowPositionLock(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Boolean
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.AllowPositionLock.Alias)
@@ -894,7 +893,7 @@ Public Class CurrencyFunction
     End Function
 
     Private Function GetGroupLotsMultiplier(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.LotsMultiplier.Alias)
@@ -903,7 +902,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Private Function GetGroupMaxLotsPerDeal(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MaxLotsPerDeal.Alias)
@@ -912,7 +911,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupMinLotsPerDeal(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Decimal
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MinLotsPerDeal.Alias)
@@ -921,7 +920,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupLimitOrderMaxAcceptRange(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.LimitOrderMaxAcceptRange.Alias)
@@ -930,7 +929,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupLimitOrderMinAcceptRange(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Dim GroupMarkup As Integer = PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.LimitOrderMinAcceptRangeMarkUp.Alias)
@@ -941,7 +940,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupStopLimitAcceptRange(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Dim GroupMarkup As Integer = PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.StopLimitAcceptRangeMarkUp.Alias)
@@ -954,7 +953,7 @@ Public Class CurrencyFunction
     End Function
 
     Public Function GetGroupMarginRequiredPerLot(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MarginRequiredPerLot.Alias)
@@ -963,7 +962,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupMarginRequiredPerLot(ByVal UserGroup As DataTable, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(FXSO.GroupSetting.MarginRequiredPerLot.Alias)
         Finally
@@ -972,7 +971,7 @@ Public Class CurrencyFunction
     End Function
 
     Public Function GetGroupMarginRequiredPerLockLot(ByVal UserGroup As String, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup(UserGroup)
             Return PS.Rows(ProductIndexToGroupIndex(ProductIndex, PS))(FXSO.GroupSetting.MarginRequiredPerLockLot.Alias)
@@ -981,7 +980,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupMarginRequiredPerLockLot(ByVal UserGroup As DataTable, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(FXSO.GroupSetting.MarginRequiredPerLockLot.Alias)
         Finally
@@ -989,7 +988,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetGroupMarkup(ByVal UserGroup As DataTable, ByVal ProductIndex As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return UserGroup.Rows(ProductIndexToGroupIndex(ProductIndex, UserGroup))(FXSO.GroupSetting.MarkUp.Alias)
         Finally
@@ -1002,7 +1001,7 @@ Public Class CurrencyFunction
     ''' GroupSettingRWL is taken, so the two locks never nest.
     ''' </summary>
     Public Function GetGroupProductAvaliable(ByVal UserGroup As DataTable, ByVal ProductIndex As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Dim ProductName As String
         Try
             ProductName = dt.Rows(ProductIndex)(FXSO.Product.ProductName.Alias)
@@ -1010,7 +1009,7 @@ Public Class CurrencyFunction
             PriceRWL.ReleaseReaderLock()
         End Try
 
-        GroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             With UserGroup
                 For p As Integer = 0 To .Rows.Count - 1
@@ -1031,7 +1030,7 @@ Public Class CurrencyFunction
     ''' Returns a copy so the caller can read it outside PriceRWL.
     ''' </summary>
     Public Function GetPriceDataTable() As DataTable
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Copy
         Finally
@@ -1049,7 +1048,7 @@ Public Class CurrencyFunction
         Return InterestGroupDT(0)
     End Function
     Public Function GetInterestGroup(ByVal InterestGroup As String) As DataTable
-        InterestGroupRWL.AcquireReaderLock(-1)
+        InterestGroupRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             ' An empty name falls back to the single interest table. An unknown name throws
             ' instead of returning Nothing.
@@ -1074,8 +1073,8 @@ Public Class CurrencyFunction
     ''' rule used for spread.
     ''' </summary>
     Public Function GetSafe(ByVal cur As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup()
             Dim Value As Integer = PS.Rows(ProductIndexToGroupIndex(cur, PS))(FXSO.GroupSetting.Safe.Alias)
@@ -1095,8 +1094,8 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetSafe(ByVal cur As Integer, ByVal GT As DataTable) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim Value As Integer = GT.Rows(ProductIndexToGroupIndex(cur, GT))(FXSO.GroupSetting.Safe.Alias)
 
@@ -1118,8 +1117,8 @@ Public Class CurrencyFunction
     ''' Group timeout plus the TimeOut value of every matching special-case table.
     ''' </summary>
     Public Function GetTimeOut(ByVal cur As Integer) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim PS As DataTable = GetGroup()
             Dim Value As Integer = PS.Rows(ProductIndexToGroupIndex(cur, PS))(FXSO.GroupSetting.TimeOut.Alias)
@@ -1139,8 +1138,8 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetTimeOut(ByVal cur As Integer, ByVal GT As DataTable) As Integer
-        GroupSettingRWL.AcquireReaderLock(-1)
-        SpecialCaseGroupSettingRWL.AcquireReaderLock(-1)
+        GroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
+        SpecialCaseGroupSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Dim Value As Integer = GT.Rows(ProductIndexToGroupIndex(cur, GT))(FXSO.GroupSetting.TimeOut.Alias)
 
@@ -1162,7 +1161,7 @@ Public Class CurrencyFunction
 
 #Region "Product"
     Public Function GetProductMarkUp(ByVal cur As String) As Integer
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.MarkUp.Alias)
         Finally
@@ -1171,7 +1170,7 @@ Public Class CurrencyFunction
     End Function
 
     Public Function GetProductAllowDeal(ByVal cur As String) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowDeal.Alias)
         Finally
@@ -1179,7 +1178,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductBackOfficeAllowDeal(ByVal cur As String) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.BackOfficeAllowDeal.Alias)
         Finally
@@ -1187,7 +1186,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAutoAcceptDealLots(ByVal cur As String) As Decimal
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AutoAcceptDealLots.Alias)
         Finally
@@ -1195,7 +1194,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowPositionLock(ByVal cur As String) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowPositionLock.Alias)
         Finally
@@ -1203,7 +1202,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowLimitOrder(ByVal cur As String) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowLimitOrder.Alias)
         Finally
@@ -1211,7 +1210,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowAdvancedLimitOrder(ByVal cur As String) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowAdvancedLimitOrder.Alias)
         Finally
@@ -1219,7 +1218,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowOneDayLimitOrder(ByVal cur As String) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowOneDayLimitOrder.Alias)
         Finally
@@ -1227,7 +1226,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowOneWeekLimitOrder(ByVal cur As String) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.AllowOneWeekLimitOrder.Alias)
         Finally
@@ -1235,7 +1234,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductDealAcceptRange(ByVal cur As String) As Integer
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(GetProductIndex(cur))(FXSO.Product.DealAcceptRange.Alias)
         Finally
@@ -1244,7 +1243,7 @@ Public Class CurrencyFunction
     End Function
 
     Public Function GetProductAllowDeal(ByVal cur As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.AllowDeal.Alias)
         Finally
@@ -1252,7 +1251,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductBackOfficeAllowDeal(ByVal cur As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.BackOfficeAllowDeal.Alias)
         Finally
@@ -1260,7 +1259,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowPositionLock(ByVal cur As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.AllowPositionLock.Alias)
         Finally
@@ -1268,7 +1267,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowLimitOrder(ByVal cur As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.AllowLimitOrder.Alias)
         Finally
@@ -1276,7 +1275,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowAdvancedLimitOrder(ByVal cur As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.AllowAdvancedLimitOrder.Alias)
         Finally
@@ -1284,7 +1283,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowOneDayLimitOrder(ByVal cur As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.AllowOneDayLimitOrder.Alias)
         Finally
@@ -1292,7 +1291,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductAllowOneWeekLimitOrder(ByVal cur As Integer) As Boolean
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.AllowOneWeekLimitOrder.Alias)
         Finally
@@ -1300,7 +1299,7 @@ Public Class CurrencyFunction
         End Try
     End Function
     Public Function GetProductDealAcceptRange(ByVal cur As Integer) As Integer
-        PriceRWL.AcquireReaderLock(-1)
+        PriceRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return dt.Rows(cur)(FXSO.Product.DealAcceptRange.Alias)
         Finally
@@ -1314,7 +1313,7 @@ Public Class CurrencyFunction
     ''' own declared type.
     ''' </summary>
     Private Function GetValue(ByVal s As String)
-        SystemSettingRWL.AcquireReaderLock(-1)
+        SystemSettingRWL.AcquireReaderLock(Timeout.Infinite)
         Try
             Return FXSO.SystemSetting.GetValue(s, SystemSettingDT)
         Finally
@@ -1515,7 +1514,7 @@ Public Class CurrencyFunction
             If ClientDT.Rows.Count > 1 Then Throw New Exception("Please Provide the username if you give the ClientDT rows size Larger Then one when construct")
             Return ClientDT.Rows(0)
         Else
-            ClientRWL.AcquireReaderLock(-1)
+            ClientRWL.AcquireReaderLock(Timeout.Infinite)
             Try
                 For i As Integer = 0 To ClientDT.Rows.Count - 1
                     If ClientDT.Rows(i)(FXSO.clientUser.User_id.Alias) = username Then Return ClientDT.Rows(i)
