@@ -44,7 +44,7 @@ Public Class Product
     Public StopLimitAcceptRange As ISNumber = New ISNumber(SF.LW.StopLimitAcceptRange(SF.LW.L), Me, NumberType.IntegerNumber, False, "30")
     Public ForeignProductGroup As New ProductGroup
     Private cc As ISConnection
-    Private ii As Integer = 1
+    Private NextSeq As Integer = 1
     Public Sub New(Optional ByVal a As ISystem = Nothing)
         MyBase.New(SF.LW.Product(SF.LW.L), a)
         ' The ProductGroup field links each product to a row of ProductGroup. Foreign tables are
@@ -100,7 +100,7 @@ Public Class Product
         Me.BackOfficeAllowDeal.InputString = "true"
         ' Seq takes the counter before it is incremented, so sample products are numbered 1 to 14
         ' in call order. Reordering the calls below renumbers them.
-        Me.Seq.InputString = ii
+        Me.Seq.InputString = NextSeq
         ' Sample rows accept up to 30 lots automatically, instead of the field default of 2.
         Me.AutoAcceptDealLots.InputString = "30"
         Me.PricePointAcceptRange.InputString = 2000
@@ -112,7 +112,7 @@ Public Class Product
         Me.AllowLimitOrder.InputString = "true"
         Me.AllowAdvancedLimitOrder.InputString = "true"
         Me.DealAcceptRange.InputString = 5
-        ii += 1
+        NextSeq += 1
         ' a() uses the connection stored by SampleRecord, so it must only be called after
         ' SampleRecord has set cc.
         cc.InsertRecord(Me).ListError()
